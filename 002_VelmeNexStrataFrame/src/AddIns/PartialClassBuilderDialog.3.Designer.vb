@@ -1,0 +1,6 @@
+Namespace AddIns
+Partial Class PartialClassBuilderDialog
+    Inherits VelmeNex.StrataFrame.UI.Windows.Forms.StandardForm
+
+End Class
+End Namespace
