@@ -60,7 +60,7 @@ namespace VelmeNex.StrataFrame.Package
                 // The empty key makes this the default data source; SetDebugMode later looks it up
                 // by string.Empty.
                 Data.ConnectionManager.AddRequiredDataSourceItem("", "SQL Connection",
-                    Data.DataSourceTypeOptions.SQLConnection, "StrataFrame",
+                    Data.DataSourceTypeOptions.SqlServer, "StrataFrame",
                     "This connection is used by all design-time components and houses the business object mappings, meta-data, messaging, and localization data.", false);
 
                 // Connections must be set before SetDebugMode, because that looks up the default

@@ -197,52 +197,52 @@ Namespace AddIns
                     Select Case Globalization.CultureInfo.CurrentCulture.LCID
                         Case 1031, 3079
                             ' German
-                            Localization.MessageLocaleID = 1031
+                            UI.Localization.MessageLocaleID = 1031
                         Case 1036, 3084
                             ' French
-                            Localization.MessageLocaleID = 1036
+                            UI.Localization.MessageLocaleID = 1036
                         Case 1040
                             ' Italian
-                            Localization.MessageLocaleID = 1040
+                            UI.Localization.MessageLocaleID = 1040
                         Case 1045
                             ' Polish
-                            Localization.MessageLocaleID = 1045
+                            UI.Localization.MessageLocaleID = 1045
                         Case 1046, 2070
                             ' Brazil
-                            Localization.MessageLocaleID = 1046
+                            UI.Localization.MessageLocaleID = 1046
                         Case 2058, 11274
                             ' Mexico/Argentina
-                            Localization.MessageLocaleID = 2058
+                            UI.Localization.MessageLocaleID = 2058
                         Case 1055
                             ' Turkish
-                            Localization.MessageLocaleID = 1055
+                            UI.Localization.MessageLocaleID = 1055
                         Case 3082
                             ' Spanish
-                            Localization.MessageLocaleID = 3082
+                            UI.Localization.MessageLocaleID = 3082
                         Case 1049
                             ' Russian
-                            Localization.MessageLocaleID = 1049
+                            UI.Localization.MessageLocaleID = 1049
                         Case 1030
                             ' Denmark
-                            Localization.MessageLocaleID = 1030
+                            UI.Localization.MessageLocaleID = 1030
                         Case 1032
                             ' Greek
-                            Localization.MessageLocaleID = 1032
+                            UI.Localization.MessageLocaleID = 1032
                         Case 1043, 2067
                             ' Dutch
-                            Localization.MessageLocaleID = 1043
+                            UI.Localization.MessageLocaleID = 1043
                         Case 1029
                             ' Czech
-                            Localization.MessageLocaleID = 1029
+                            UI.Localization.MessageLocaleID = 1029
                         Case 2052
                             ' Chinese - PRC
-                            Localization.MessageLocaleID = 2052
+                            UI.Localization.MessageLocaleID = 2052
                         Case 3076
                             ' Chinese - Hong Kong
-                            Localization.MessageLocaleID = 3076
+                            UI.Localization.MessageLocaleID = 3076
                         Case Else
                             ' default to English
-                            Localization.MessageLocaleID = &H409
+                            UI.Localization.MessageLocaleID = &H409
                     End Select
 
                     ' The add-in's own English messages come from this assembly first. Each of the
@@ -250,61 +250,61 @@ Namespace AddIns
                     ' Select above can set needs a file in all three blocks, so a new Case needs
                     ' three new lines here. If a DLL is missing, LoadFile throws and control jumps
                     ' to the outer Catch, which skips the data sources and the whole menu.
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.GetExecutingAssembly(), "VelmeNex.StrataFrame.Messages_1033.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.GetExecutingAssembly(), "VelmeNex.StrataFrame.Messages_1033.XML")
 
                     ' StrataFrame Base Messages
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1031.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1033.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1036.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1040.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1046.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1049.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_2058.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1030.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1032.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1043.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1029.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_2052.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_3076.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_3082.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1055.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1045.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1031.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1033.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1036.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1040.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1046.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1049.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_2058.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1030.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1032.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1043.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1029.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_2052.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_3076.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_3082.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1055.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Base.dll"), "VelmeNex.StrataFrame.Messages_1045.XML")
 
                     ' StrataFrame Business Messages
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1031.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1033.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1036.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1040.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1046.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1049.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_2058.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1030.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1032.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1043.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1029.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_2052.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_3076.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_3082.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1055.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1045.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1031.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1033.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1036.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1040.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1046.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1049.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_2058.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1030.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1032.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1043.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1029.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_2052.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_3076.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_3082.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1055.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame Business.dll"), "VelmeNex.StrataFrame.Messages_1045.XML")
 
                     ' StrataFrame UI Messages
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1031.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1033.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1036.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1040.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1046.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1049.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_2058.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1030.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1032.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1043.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1029.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_2052.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_3076.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_3082.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1055.XML")
-                    Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1045.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1031.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1033.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1036.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1040.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1046.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1049.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_2058.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1030.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1032.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1043.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1029.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_2052.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_3076.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_3082.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1055.XML")
+                    UI.Localization.RegisterEmbeddedXmlFile(System.Reflection.Assembly.LoadFile(mfCom & "VelmeNex StrataFrame UI.dll"), "VelmeNex.StrataFrame.Messages_1045.XML")
 
                     ' Configure the Data Sources
                     SetDataSources()
@@ -680,7 +680,7 @@ Namespace AddIns
                         VelmeNex.StrataFrame.AddIns.ThreadSafeEvent.CreateThreadSafeEvent(_DTE)
 
                     ElseIf commandName.Equals(CREATE_PROPS_COMMAND_NAME) Then
-                        VelmeNex.StrataFrame.AddIns.PropertyGenerator.CreateProperties(_DTE)
+                        VelmeNex.StrataFrame.PropertyGenerator.CreateProperties(_DTE)
 
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_COMMAND_NAME) Then
                         ' The Boolean is True for the first three serialization commands and False
@@ -795,16 +795,16 @@ Namespace AddIns
         ''' <param name="exePath">full path for exe</param>
         ''' <returns>created process</returns>
         ''' <remarks></remarks>
-        Private Function LaunchExe(ByVal exePath As String) As Diagnostics.Process
-            Dim proc As Diagnostics.Process
-            Dim psi As Diagnostics.ProcessStartInfo
+        Private Function LaunchExe(ByVal exePath As String) As System.Diagnostics.Process
+            Dim proc As System.Diagnostics.Process
+            Dim psi As System.Diagnostics.ProcessStartInfo
 
             ' The working directory is the exe's own folder, so relative paths used by the tool
             ' resolve beside it. An empty or missing path throws here or in Process.Start, and
             ' Exec reports it through its message box.
-            psi = New Diagnostics.ProcessStartInfo With {.FileName = exePath, _
+            psi = New System.Diagnostics.ProcessStartInfo With {.FileName = exePath, _
                                                             .WorkingDirectory = IO.Path.GetDirectoryName(exePath)}
-            proc = Diagnostics.Process.Start(psi)
+            proc = System.Diagnostics.Process.Start(psi)
             Return proc
         End Function
 

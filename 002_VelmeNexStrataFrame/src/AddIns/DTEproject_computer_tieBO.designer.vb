@@ -51,7 +51,7 @@ Public Class DTEproject_computer_tieBO
         tmpParentRelationship1.ParentPrimaryKeyField = New String() {"proj_pk"}
         Me.ParentRelationship = tmpParentRelationship1
         Me.RowVersionOrTimestampColumn = "pct_Version"
-        Me.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.RowVersionOrTimestamp
+        Me.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.OptimisticRowVersion
         Me.UpdateUsingStoredProcedure = True
 	End Sub
 	

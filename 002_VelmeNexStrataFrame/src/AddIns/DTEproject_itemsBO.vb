@@ -179,7 +179,7 @@ Public Class DTEproject_itemsBO
     RequiredFields.AddRange(New VelmeNex.StrataFrame.Business.RequiredField() {Item2, Item3, Item4, Item5, Item6, Item7})
 
     RowVersionOrTimestampColumn = "pitem_Version"
-    UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.TimeStampOrRowVersionColumn
+    UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.OptimisticRowVersion
     UpdateUsingStoredProcedure = True
   End Sub
 
@@ -1564,7 +1564,7 @@ Public Class DTEproject_itemsBO
           Return GetOleDbConnectionString(pitem_proj_pk)
         Case BusinessObjectMapperStructureType.Oracle
           Return GetOracleConnectionString(pitem_proj_pk)
-        Case BusinessObjectMapperStructureType.SqlClient
+        Case BusinessObjectMapperStructureType.SqlServer
           Return GetSqlConnectionString(pitem_proj_pk)
         Case BusinessObjectMapperStructureType.DatabaseDeploymentToolkit
           Return GetDb2ConnectionString(pitem_proj_pk)

@@ -115,7 +115,7 @@ Partial Class PartialClassBuilderBODialog
         Me.ProjectItems.ParentContainer = Me
         Me.ProjectItems.RowVersionOrTimestampColumn = "pitem_Version"
         Me.ProjectItems.SynchronizingObject = Me
-        Me.ProjectItems.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.RowVersionOrTimestampComparison
+        Me.ProjectItems.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.OptimisticRowVersion
         Me.ProjectItems.UpdateUsingStoredProcedure = True
         '
         'chkOverridePK

@@ -638,7 +638,7 @@ Namespace AddIns
 
         Private Sub tvProjects_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvProjects.MouseDown
 
-            If e.Button = Windows.Forms.MouseButtons.Right Then
+            If e.Button = System.Windows.Forms.MouseButtons.Right Then
 
                 ' Right-clicking selects the node under the cursor so the context menu acts on it.
                 ' That programmatic selection is filtered out in AfterSelect, so HandleAfterSelect
@@ -664,7 +664,7 @@ Namespace AddIns
             _ListSorter.ListAutoInvertSortOrder = True
             ' With auto-invert on, clicking the current sort column again reverses the order,
             ' while a new column starts ascending.
-            _ListSorter.SetSort(Windows.Forms.SortOrder.Ascending, e.Column)
+            _ListSorter.SetSort(System.Windows.Forms.SortOrder.Ascending, e.Column)
             ' Asign the ListViewItemSorter property to the ListViewColumnSorter 
             ' class created to sort the ListView.
             lvList.ListViewItemSorter = _ListSorter

@@ -84,7 +84,7 @@ Partial Class PartialClassBuilderDialog
     Public Event BuildStarted As BuildStartedEventHandler
     Public Event BuildingBOStarted As BuildingBOStartedEventHandler
     Public Event BuildingProjectStarted As BuildingProjectStartedEventHandler
-    Public Event BuildingBOComplete As BuildingBOCompleteEventHandler
+    Friend Event BuildingBOComplete As BuildingBOCompleteEventHandler
     Public Event BuildingProjectCompleted As BuildingProjectCompletedEventHandler
     Public Event BuildComplete As BuildCompleteEventHandler
     Public Event BuildWarning As BuildWarningEventHandler

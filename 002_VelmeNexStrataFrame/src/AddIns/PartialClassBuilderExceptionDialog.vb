@@ -197,7 +197,7 @@ Public Class PartialClassBuilderExceptionDialog
         Select Case NullTypeSelected
             ' Only the replacement options use a replacement value. Every other option clears the
             ' box so a stale value is not saved with the field.
-            Case AllowNullTypeOptions.ReplaceWithBlank, AllowNullTypeOptions.ReplaceWithNull, AllowNullTypeOptions.Replacewith
+            Case AllowNullTypeOptions.ReturnAlternateOnNull, AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                 Me.txtNullReplacement.Enabled = True
             Case Else
                 Me.txtNullReplacement.Enabled = False

@@ -80,7 +80,7 @@ Partial Class PartialClassBuilderProjectDialog
         Me.Projects.ParentContainer = Me
         Me.Projects.RowVersionOrTimestampColumn = "proj_Version"
         Me.Projects.SynchronizingObject = Me
-        Me.Projects.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.DatabaseTimestamp
+        Me.Projects.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.OptimisticRowVersion
         Me.Projects.UpdateUsingStoredProcedure = True
         '
         'grpProjectName
@@ -402,7 +402,7 @@ Partial Class PartialClassBuilderProjectDialog
         Me.ProjectItems.ParentContainer = Me
         Me.ProjectItems.RowVersionOrTimestampColumn = "pitem_Version"
         Me.ProjectItems.SynchronizingObject = Me
-        Me.ProjectItems.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.DatabaseTimestamp
+        Me.ProjectItems.UpdateConcurrencyType = VelmeNex.StrataFrame.Data.ConcurrencyTypeOptions.OptimisticRowVersion
         Me.ProjectItems.UpdateUsingStoredProcedure = True
         '
         'PartialClassBuilderProjectDialog

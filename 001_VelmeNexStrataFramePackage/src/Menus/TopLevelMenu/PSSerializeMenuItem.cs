@@ -2,6 +2,7 @@ using EnvDTE;
 using EnvDTE80;
 
 using Microsoft.VisualStudio.Shell;
+using VelmeNex.StrataFrame.AddIns;
 
 namespace VelmeNex.StrataFrame.Package.Menus.TopLevelMenu
 {

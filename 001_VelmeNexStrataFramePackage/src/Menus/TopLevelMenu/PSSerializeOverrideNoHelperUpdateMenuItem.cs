@@ -1,6 +1,7 @@
 using EnvDTE80;
 
 using Microsoft.VisualStudio.Shell;
+using VelmeNex.StrataFrame.AddIns;
 
 namespace VelmeNex.StrataFrame.Package.Menus.TopLevelMenu
 {

@@ -45,7 +45,7 @@ Namespace AddIns.Wizards
         Public Sub RunStarted(ByVal automationObject As Object, ByVal replacementsDictionary As System.Collections.Generic.Dictionary(Of String, String), ByVal runKind As Microsoft.VisualStudio.TemplateWizard.WizardRunKind, ByVal customParams() As Object) Implements Microsoft.VisualStudio.TemplateWizard.IWizard.RunStarted
             Dim templateDlg As New GenericBBSWizardDialog(CType(automationObject, DTE2))
 
-            If templateDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If templateDlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Dictionary.Add throws on a key already present, so each token is added only once
                 ' per run.
                 replacementsDictionary.Add("$BBS_BO_FullNameToUse$", templateDlg.ReportingBusinessObjectFullName)

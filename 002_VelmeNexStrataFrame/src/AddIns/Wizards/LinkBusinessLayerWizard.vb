@@ -42,7 +42,7 @@ Public Class LinkBusinessLayerWizard
 
         ' Cancelling does not throw. The template run goes on, but every item is skipped and no
         ' placeholders are added.
-        If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             _ContinueWithAdd = True
 
             ' Full type names from the dialog are substituted as they are into the template's

@@ -41,7 +41,7 @@ Public Class ReportingBusinessObjectWizard
     Public Sub RunStarted(ByVal automationObject As Object, ByVal replacementsDictionary As System.Collections.Generic.Dictionary(Of String, String), ByVal runKind As Microsoft.VisualStudio.TemplateWizard.WizardRunKind, ByVal customParams() As Object) Implements IWizard.RunStarted
         Dim dlg As New ReportingBusinessObjectWizardDialog(automationObject)
 
-        If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             replacementsDictionary.Add("$BBS_BO_FullNameToUse$", dlg.ReportingBusinessObjectFullName)
             replacementsDictionary.Add("$Reporting_Namespace$", dlg.ReportingNamespace)
             replacementsDictionary.Add("$Source_BusinessObject_FullName$", dlg.SourceBusinessObjectFullName)

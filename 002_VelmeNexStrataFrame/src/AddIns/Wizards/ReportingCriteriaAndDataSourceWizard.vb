@@ -21,7 +21,7 @@ Public Class ReportingCriteriaAndDataSourceWizard
         ' CType throws InvalidCastException if the host's automation object is not a DTE2.
         Dim _dialog As New ReportingCriteriaAndDataSourceWizardDialog(CType(automationObject, DTE2))
 
-        If _dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If _dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
             ' Keys must match the template's placeholders, dollar signs included; Add throws if a
             ' key is already present.

@@ -80,14 +80,14 @@ Namespace AddIns.Wizards
         End Sub
 
         Private Sub ReportWizard_CancelClicked() Handles ReportWizard.CancelClicked
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End Sub
 
         Private Sub ReportWizard_FinishClicked() Handles ReportWizard.FinishClicked
             ' When validation fails, DialogResult is left unset and the dialog stays open.
             If ValidateSelections() = True Then
                 GenerateDataSourceCode()
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
             End If
         End Sub
 

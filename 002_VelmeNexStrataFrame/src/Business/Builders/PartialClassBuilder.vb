@@ -174,7 +174,7 @@ Namespace Business.Builders
         Return IsCustomType OrElse _
         IsCustomCode OrElse _
         AllowDeleted OrElse _
-        AllowNullType <> AllowNullTypeOptions.None OrElse _
+        AllowNullType <> AllowNullTypeOptions.DoNotAllowNulls OrElse _
         IsSerialized OrElse _
         TrimType <> PropertyTrimOptions.None OrElse _
         IsReadOnly OrElse _

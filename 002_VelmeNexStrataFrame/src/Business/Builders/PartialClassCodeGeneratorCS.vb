@@ -1259,7 +1259,7 @@ Namespace Business.Builders
                 ' replacement of -1, setting -1 stores DBNull and reading returns -1.
                 Case AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                     lcReturn.Append("if (value != ")
-                    If Me._ChangingEvents <> FieldEventsOptions.None Then
+                    If Me._ChangingEvents <> FieldEventsOptions.DoNotGenerateEvents Then
                         lcReturn.Append("(" & FieldInfo.DataType & ")e.FieldValue")
                     Else
                         lcReturn.Append(FieldInfo.NullReplacementValue)

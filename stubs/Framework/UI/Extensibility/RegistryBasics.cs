@@ -1,0 +1,55 @@
+// Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
+// Stands in for VelmeNex.StrataFrame.Extensibility.RegistryBasics, which looks up in the
+// registry where the framework's tools are installed and which optional parts are present.
+namespace VelmeNex.StrataFrame.Extensibility
+{
+    public static class RegistryBasics
+    {
+        /// <summary>Full path of the application theme editor.</summary>
+        public static string GetApplicationThemeFullExePath()
+        {
+            return "";
+        }
+
+        /// <summary>Full path of the messaging editor.</summary>
+        public static string GetMessagingFullExePath()
+        {
+            return "";
+        }
+
+        /// <summary>Full path of the Database Deployment Toolkit (meta-data editor).</summary>
+        public static string GetMetaDataFullExePath()
+        {
+            return "";
+        }
+
+        /// <summary>Full path of the role-based security editor.</summary>
+        public static string GetSecurityEditorFullExePath()
+        {
+            return "";
+        }
+
+        /// <summary>Whether the custom add-in is installed.</summary>
+        public static bool IsCustomAddInInstalled()
+        {
+            return false;
+        }
+
+        /// <summary>Whether the thread-safe event add-in is installed.</summary>
+        public static bool IsThreadSafeEventInstalled()
+        {
+            return false;
+        }
+
+        /// <summary>Whether this computer is set up for the framework's own developers.</summary>
+        public static bool IsVelmeNexDeveloper()
+        {
+            return false;
+        }
+
+        /// <summary>Starts the licence activation client.</summary>
+        public static void StartActivationClient()
+        {
+        }
+    }
+}

@@ -1,0 +1,51 @@
+// Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
+// Stands in for VelmeNex.StrataFrame.UI.Windows.Forms.ComboBox, a combo box whose SelectedValue
+// is bound to a field (BindingField) of a business object's current row, and which raises
+// ParentFormLoading when its host form loads so the list can be filled before binding.
+using System;
+using System.ComponentModel;
+using VelmeNex.StrataFrame.Business;
+using SWF = System.Windows.Forms;
+
+namespace VelmeNex.StrataFrame.UI.Windows.Forms
+{
+    public class ComboBox : SWF.ComboBox
+    {
+        public delegate void ParentFormLoadingEventHandler();
+
+        /// <summary>Raised when the host form (ParentContainer) loads.</summary>
+        public event ParentFormLoadingEventHandler ParentFormLoading;
+
+        private SWF.ContainerControl _parentContainer;
+
+        /// <summary>The form the combo box sits on; its loading raises ParentFormLoading.</summary>
+        [DefaultValue(null)]
+        public SWF.ContainerControl ParentContainer
+        {
+            get { return _parentContainer; }
+            set
+            {
+                if (_parentContainer is SWF.Form oldForm) oldForm.Load -= ParentForm_Load;
+                _parentContainer = value;
+                if (_parentContainer is SWF.Form newForm) newForm.Load += ParentForm_Load;
+            }
+        }
+
+        /// <summary>The business object whose current row the combo box shows.</summary>
+        [DefaultValue(null)]
+        public BusinessLayer BusinessObject { get; set; }
+
+        /// <summary>The name of the business object's property SelectedValue is bound to.</summary>
+        [DefaultValue("")]
+        public string BindingField { get; set; } = "";
+
+        /// <summary>Whether the BusinessObject has been looked at by the designer.</summary>
+        [DefaultValue(false)]
+        public bool BusinessObjectEvaluated { get; set; }
+
+        private void ParentForm_Load(object sender, EventArgs e)
+        {
+            ParentFormLoading?.Invoke();
+        }
+    }
+}

@@ -1,0 +1,48 @@
+// Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
+// Stands in for VelmeNex.StrataFrame.UI.Windows.Forms.SyntaxEditor, a code editor colouring the
+// syntax of the chosen language whose Text is bound to a String field of a business object, for
+// its line-number gutter SyntaxEditorLineNumbers, and for the SyntaxEditorLanguage choice.
+using System.ComponentModel;
+using System.Drawing;
+using VelmeNex.StrataFrame.Business;
+using SWF = System.Windows.Forms;
+
+namespace VelmeNex.StrataFrame.UI.Windows.Forms
+{
+    /// <summary>The language a SyntaxEditor colours.</summary>
+    public enum SyntaxEditorLanguage
+    {
+        CSharp,
+        VisualBasic
+    }
+
+    public class SyntaxEditor : SWF.RichTextBox
+    {
+        /// <summary>The language whose syntax is coloured.</summary>
+        [DefaultValue(SyntaxEditorLanguage.CSharp)]
+        public SyntaxEditorLanguage SyntaxLanguage { get; set; } = SyntaxEditorLanguage.CSharp;
+
+        /// <summary>The business object whose current row the editor shows.</summary>
+        [DefaultValue(null)]
+        public BusinessLayer BusinessObject { get; set; }
+
+        /// <summary>The name of the business object's property the text is bound to.</summary>
+        [DefaultValue("")]
+        public string BindingField { get; set; } = "";
+
+        /// <summary>Whether the BusinessObject has been looked at by the designer.</summary>
+        [DefaultValue(false)]
+        public bool BusinessObjectEvaluated { get; set; }
+    }
+
+    /// <summary>A gutter showing the line numbers of a SyntaxEditor.</summary>
+    public class SyntaxEditorLineNumbers : SWF.Control
+    {
+        /// <summary>The editor whose lines are numbered.</summary>
+        [DefaultValue(null)]
+        public SyntaxEditor Editor { get; set; }
+
+        /// <summary>The font the numbers are drawn in.</summary>
+        public Font NumbersFont { get; set; }
+    }
+}

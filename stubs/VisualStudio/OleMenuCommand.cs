@@ -1,0 +1,35 @@
+// Stand-in for the Visual Studio SDK's OleMenuCommandService and OleMenuCommand: a command table
+// keyed by CommandID, whose commands run their query, invoke and change callbacks.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel.Design;
+
+namespace Microsoft.VisualStudio.Shell
+{
+    public class OleMenuCommandService : MenuCommandService
+    {
+        public OleMenuCommandService(IServiceProvider serviceProvider) : base(serviceProvider)
+        {
+        }
+    }
+
+    public class OleMenuCommand : MenuCommand
+    {
+        private readonly EventHandler _beforeQueryStatus;
+
+        public OleMenuCommand(EventHandler invokeHandler, EventHandler changeHandler, EventHandler beforeQueryStatus, CommandID id)
+            : base(invokeHandler, id)
+        {
+            _beforeQueryStatus = beforeQueryStatus;
+            if (changeHandler != null)
+                CommandChanged += changeHandler;
+        }
+
+        /// <summary>Asks the owner of the command for its state, as the IDE does before showing a menu.</summary>
+        public void QueryStatus()
+        {
+            if (_beforeQueryStatus != null)
+                _beforeQueryStatus(this, EventArgs.Empty);
+        }
+    }
+}
