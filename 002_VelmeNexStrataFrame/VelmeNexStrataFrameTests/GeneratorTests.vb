@@ -1,0 +1,48 @@
+Imports System.Management
+Imports VelmeNex.StrataFrame.AddIns
+Imports VelmeNex.StrataFrame.Business.Builders
+
+''' <summary>
+''' The partial-class generators, fed the field table the mapper builds for a source table.
+''' </summary>
+Public Class GeneratorTests
+
+    Private Shared Function CustomerParameters(ByVal Language As CodeLanguage) As PartialClassBuildParameters
+        Dim Fields As New DataTable("Fields")
+        Fields.Columns.AddRange(PartialClassBuilderDialog.CreateFieldsTableSchema())
+        Fields.Rows.Add(New Object() {"cust_pk", "Key", "", 0, 0, True, 4, "", False, "", "System.Int32", CInt(SqlDbType.Int), False, "", 0, 0, False, "", False, "cust_pk", False})
+        Fields.Rows.Add(New Object() {"cust_name", "Name", "", 0, 1, False, 50, "", False, "", "System.String", CInt(SqlDbType.VarChar), False, "", 0, 0, True, "", False, "cust_name", False})
+
+        Dim Parameters As New PartialClassBuildParameters With {
+            .ClassName = "CustomerBO", .NamespaceName = "Sales", .Database = "Shop",
+            .TableName = "Customers", .TableSchema = "dbo", .InitialCode = "",
+            .Language = Language, .NativeDbType = GetType(SqlDbType)}
+        Parameters.Fields = New PartialClassBuilderFieldInfoCollection()
+        For Each Row As DataRow In Fields.Rows
+            Parameters.Fields.Add(Row)
+        Next
+        Return Parameters
+    End Function
+
+    <Fact>
+    Public Sub VisualBasicGeneratorWritesTheMappedClass()
+        Dim Code As String = New PartialClassCodeGeneratorVB(CustomerParameters(CodeLanguage.VB)).GeneratePartialClass()
+
+        Assert.Contains("Namespace Sales", Code)
+        Assert.Contains("Partial Public Class CustomerBO", Code)
+        Assert.Contains("Public Property [cust_pk]() As System.Int32", Code)
+        Assert.Contains("Public ReadOnly Property [cust_name]() As System.String", Code)
+        Assert.Contains("""Customers""", Code)
+    End Sub
+
+    <Fact>
+    Public Sub CSharpGeneratorWritesTheMappedClass()
+        Dim Code As String = New PartialClassCodeGeneratorCS(CustomerParameters(CodeLanguage.CSharp)).GeneratePartialClass()
+
+        Assert.Contains("namespace Sales", Code)
+        Assert.Contains("partial class CustomerBO", Code)
+        Assert.Contains("public System.Int32 cust_pk", Code)
+        Assert.Contains("""Customers""", Code)
+    End Sub
+
+End Class
