@@ -152,8 +152,8 @@ namespace VelmeNex.StrataFrame.Package
         {           
             // The shared assemblies are expected in CommonProgramFiles under VelmeNex\StrataFrame;
             // a missing file makes Assembly.LoadFile throw, and nothing here catches it.
-            string sharedPath = Path.Combine(
-                Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles), @"VelmeNex\StrataFrame");
+            string sharedPath = Path.GetFullPath(Path.Combine(
+                Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles) + @"\", @"VelmeNex\StrataFrame"));
 
             //set what language to use based on the Visual Studio language
             switch (CultureInfo.CurrentCulture.LCID)

@@ -1,5 +1,6 @@
 // Stand-in for the Visual Studio SDK's OleMenuCommandService and OleMenuCommand: a command table
-// keyed by CommandID, whose commands run their query, invoke and change callbacks.
+// keyed by CommandID, whose commands run their query, invoke and change callbacks. The service
+// also lists its commands, as the IDE's menus do.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel.Design;
@@ -8,9 +9,20 @@ namespace Microsoft.VisualStudio.Shell
 {
     public class OleMenuCommandService : MenuCommandService
     {
+        private readonly List<MenuCommand> _commands = new List<MenuCommand>();
+
         public OleMenuCommandService(IServiceProvider serviceProvider) : base(serviceProvider)
         {
         }
+
+        public override void AddCommand(MenuCommand command)
+        {
+            base.AddCommand(command);
+            _commands.Add(command);
+        }
+
+        /// <summary>The registered commands, in the order they were added.</summary>
+        public IEnumerable<MenuCommand> Commands { get { return _commands; } }
     }
 
     public class OleMenuCommand : MenuCommand

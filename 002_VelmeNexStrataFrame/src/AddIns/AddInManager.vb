@@ -168,7 +168,7 @@ Namespace AddIns
 
             ' Later paths are built by plain concatenation, so this folder must end in a separator
             ' before the subfolder and DLL names are appended.
-            Dim mfCom As String = StringBasics.AddBS(Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles))
+            Dim mfCom As String = IO.Path.GetFullPath(StringBasics.AddBS(Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles)))
 
             Try
                 Dim mnu As Microsoft.VisualStudio.CommandBars.CommandBarPopup = Nothing

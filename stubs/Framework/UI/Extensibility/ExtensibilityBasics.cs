@@ -26,13 +26,15 @@ namespace VelmeNex.StrataFrame.Extensibility
 
         /// <summary>
         /// Checks the framework licence. The product is not licensed here, so this always tells
-        /// the user so and answers false.
+        /// the user so, in a message window (Form) or a message box (MessageBox), and answers false.
         /// </summary>
         public static bool VerifyFxLicense(LicenseInfo.WindowStyle style, object owner)
         {
             const string text = "StrataFrame is not licensed on this computer.";
             SWF.IWin32Window ownerWindow = owner as SWF.IWin32Window;
-            if (ownerWindow != null)
+            if (style == LicenseInfo.WindowStyle.Form)
+                Messaging.MessageForm.ShowMessage(new Messaging.MessageItem { Text = text, Title = "StrataFrame", MessageIcon = Messaging.MessagingIcon.Exclamation });
+            else if (ownerWindow != null)
                 SWF.MessageBox.Show(ownerWindow, text, "StrataFrame", SWF.MessageBoxButtons.OK, SWF.MessageBoxIcon.Exclamation);
             else
                 SWF.MessageBox.Show(text, "StrataFrame", SWF.MessageBoxButtons.OK, SWF.MessageBoxIcon.Exclamation);
@@ -51,11 +53,14 @@ namespace VelmeNex.StrataFrame.Extensibility
             return _dte;
         }
 
-        /// <summary>The folder the framework's assemblies are installed in, ending with a backslash.</summary>
+        /// <summary>
+        /// The folder the framework's assemblies are installed in (VelmeNex\StrataFrame under the
+        /// common program files), as a full path ending with a separator.
+        /// </summary>
         public static string GetCommonFolder()
         {
             string common = Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles);
-            return Path.Combine(common, @"VelmeNex\StrataFrame") + @"\";
+            return Path.GetFullPath(Strings.StringBasics.AddBS(common) + @"VelmeNex\StrataFrame\");
         }
 
         /// <summary>Full names of the business object classes of a project.</summary>

@@ -1,10 +1,22 @@
 // Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
 // Stands in for VelmeNex.StrataFrame.Extensibility.RegistryBasics, which looks up in the
 // registry where the framework's tools are installed and which optional parts are present.
+using Microsoft.Win32;
+
 namespace VelmeNex.StrataFrame.Extensibility
 {
     public static class RegistryBasics
     {
+        /// <summary>The tool's exe in the InstallPath of HKLM\SOFTWARE\VelmeNex\&lt;tool&gt;, or "" when the tool is not installed.</summary>
+        private static string InstalledExe(string tool, string exe)
+        {
+            using (RegistryKey key = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\VelmeNex\" + tool, false))
+            {
+                object path = key == null ? null : key.GetValue("InstallPath");
+                return path == null ? "" : path + @"\" + exe;
+            }
+        }
+
         /// <summary>Full path of the application theme editor.</summary>
         public static string GetApplicationThemeFullExePath()
         {
@@ -14,19 +26,19 @@ namespace VelmeNex.StrataFrame.Extensibility
         /// <summary>Full path of the messaging editor.</summary>
         public static string GetMessagingFullExePath()
         {
-            return "";
+            return InstalledExe("Messaging", "SFMessaging.exe");
         }
 
         /// <summary>Full path of the Database Deployment Toolkit (meta-data editor).</summary>
         public static string GetMetaDataFullExePath()
         {
-            return "";
+            return InstalledExe("MetaData", "DatabaseDTK.exe");
         }
 
         /// <summary>Full path of the role-based security editor.</summary>
         public static string GetSecurityEditorFullExePath()
         {
-            return "";
+            return InstalledExe("Security", "SecurityMaintenance.exe");
         }
 
         /// <summary>Whether the custom add-in is installed.</summary>

@@ -6,8 +6,12 @@ using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
-    public class ThemedGroupBox : SWF.Panel
+    public class ThemedGroupBox : SWF.Panel, ISupportInitialize
     {
+        /// <summary>The designer brackets its settings with BeginInit/EndInit; nothing waits for them.</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         private string _title = "";
 
         /// <summary>The text of the title bar.</summary>

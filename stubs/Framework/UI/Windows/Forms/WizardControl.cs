@@ -21,10 +21,41 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         public event FinishClickedEventHandler FinishClicked;
 
         private readonly WizardPageCollection _pages;
+        private readonly SWF.Button _back = new SWF.Button { Name = "cmdBack", Text = "< &Back" };
+        private readonly SWF.Button _next = new SWF.Button { Name = "cmdNext", Text = "&Next >" };
+        private readonly SWF.Button _finish = new SWF.Button { Name = "cmdFinish", Text = "&Finish" };
+        private readonly SWF.Button _cancel = new SWF.Button { Name = "cmdCancel", Text = "Cancel" };
 
         public WizardControl()
         {
             _pages = new WizardPageCollection();
+            var footer = new SWF.FlowLayoutPanel { Dock = SWF.DockStyle.Bottom, Height = 36, FlowDirection = SWF.FlowDirection.RightToLeft };
+            footer.Controls.AddRange(new SWF.Control[] { _cancel, _finish, _next, _back });
+            Controls.Add(footer);
+            _back.Click += (s, e) => Navigate(-1);
+            _next.Click += (s, e) => Navigate(1);
+            _finish.Click += (s, e) => OnFinishClicked();
+            _cancel.Click += (s, e) => OnCancelClicked();
+        }
+
+        /// <summary>Shows the first page when the wizard first appears.</summary>
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            if (ActivePage == null && _pages.Count > 0)
+                SetActivePage(_pages[0]);
+        }
+
+        /// <summary>Asks the active page, then moves by one page (or to the page it names).</summary>
+        private void Navigate(int step)
+        {
+            if (ActivePage == null) return;
+            var e = new NextBackEventArgs();
+            if (step > 0) ActivePage.OnNextClicked(e); else ActivePage.OnBackClicked(e);
+            if (e.CancelNavigation) return;
+            int index = _pages.IndexOf(ActivePage) + step;
+            var target = e.NextPageToLoad ?? (index >= 0 && index < _pages.Count ? _pages[index] : null);
+            if (target != null) SetActivePage(target);
         }
 
         /// <summary>The wizard's pages, in order.</summary>
@@ -84,14 +115,19 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         {
             ActivePage = page;
             if (page == null) return;
-            page.Visible = true;
+            foreach (var other in _pages)
+                other.Visible = other == page;
             page.BringToFront();
+            int index = _pages.IndexOf(page);
+            _back.Enabled = index > 0;
+            _next.Enabled = index < _pages.Count - 1;
             page.OnPageActivated(new PageEventArgs());
         }
 
         /// <summary>Enables or disables a navigation button.</summary>
         public void SetNavigationButtonStatus(WizardNavigationButtons button, WizardNavigationButtonStatus status)
         {
+            (button == WizardNavigationButtons.Next ? _next : _finish).Enabled = status == WizardNavigationButtonStatus.Enabled;
         }
 
         internal void OnCancelClicked()
@@ -124,6 +160,11 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         public WizardPage this[int index]
         {
             get { return _list[index]; }
+        }
+
+        internal int IndexOf(WizardPage page)
+        {
+            return _list.IndexOf(page);
         }
 
         /// <summary>Appends the given pages.</summary>
