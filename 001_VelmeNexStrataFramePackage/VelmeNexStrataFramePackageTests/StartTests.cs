@@ -6,6 +6,9 @@ using System.Threading;
 using VelmeNex.StrataFrame.Host;
 using Xunit;
 
+// Every test of this assembly drives windows on the IDE's one UI thread, so they run one at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace VelmeNex.StrataFrame.Package.Tests
 {
     /// <summary>
@@ -15,7 +18,6 @@ namespace VelmeNex.StrataFrame.Package.Tests
     /// </summary>
     public sealed class IdeSession : IDisposable
     {
-        private readonly BlockingCollection<Action> _work = new BlockingCollection<Action>();
         private readonly string folder;
 
         public IdeSession()
@@ -27,10 +29,6 @@ namespace VelmeNex.StrataFrame.Package.Tests
             File.WriteAllText(Path.Combine(folder, "Sample", "Sample.csproj"),
                 "<Project><ItemGroup><Compile Include=\"Class1.cs\" /></ItemGroup></Project>");
             File.WriteAllText(Path.Combine(folder, "Sample", "Class1.cs"), "public class Class1 { }\n");
-            Thread ui = new Thread(() => { foreach (Action action in _work.GetConsumingEnumerable()) action(); });
-            ui.SetApartmentState(ApartmentState.STA);
-            ui.IsBackground = true;
-            ui.Start();
             Run(() =>
             {
                 Host = new IdeHost(folder) { CloseWindowsAfter = 300, Log = TextWriter.Null };
@@ -40,21 +38,14 @@ namespace VelmeNex.StrataFrame.Package.Tests
 
         public IdeHost Host { get; private set; }
 
-        /// <summary>Runs the action on the session's UI thread and waits for it.</summary>
+        /// <summary>Runs the action on the IDE's UI thread and waits for it.</summary>
         public void Run(Action action)
         {
-            Exception failure = null;
-            using (ManualResetEventSlim done = new ManualResetEventSlim())
-            {
-                _work.Add(() => { try { action(); } catch (Exception ex) { failure = ex; } done.Set(); });
-                done.Wait();
-            }
-            if (failure != null) throw new Exception("Failed on the UI thread", failure);
+            UiThread.Run(action);
         }
 
         public void Dispose()
         {
-            _work.CompleteAdding();
             Directory.Delete(folder, true);
         }
     }

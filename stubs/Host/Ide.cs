@@ -13,7 +13,7 @@ using EnvDTE;
 namespace VelmeNex.StrataFrame.Host
 {
     [Face(typeof(IdeFace))]
-    public class Ide
+    public partial class Ide
     {
         public Ide(string solutionFolder)
         {
@@ -83,7 +83,7 @@ namespace VelmeNex.StrataFrame.Host
 
     /// <summary>A project: its file and the items its Compile, Content, None and EmbeddedResource entries list.</summary>
     [Face(typeof(Project))]
-    public class Proj
+    public partial class Proj
     {
         public Proj(Sln solution, string name, string file)
         {
@@ -113,7 +113,7 @@ namespace VelmeNex.StrataFrame.Host
     }
 
     [Face(typeof(ProjectItems))]
-    public class Items : IEnumerable
+    public partial class Items : IEnumerable
     {
         private readonly List<Item> _items = new List<Item>();
         public Items(object parent) { Parent = parent; }
@@ -137,7 +137,7 @@ namespace VelmeNex.StrataFrame.Host
 
     /// <summary>A file or folder of a project; a folder's files are its own ProjectItems.</summary>
     [Face(typeof(ProjectItem))]
-    public class Item
+    public partial class Item
     {
         public Item(Items collection, string name, string path)
         {
@@ -157,7 +157,7 @@ namespace VelmeNex.StrataFrame.Host
 
     /// <summary>An open document: the file's text in a buffer, written back by Save.</summary>
     [Face(typeof(Document))]
-    public class Doc
+    public partial class Doc
     {
         public Doc(string file)
         {
@@ -195,15 +195,15 @@ namespace VelmeNex.StrataFrame.Host
     }
 
     [Face(typeof(Events))]
-    public class Evts
+    public partial class Evts
     {
-        public Evts() { SolutionEvents = new SolEvents(); }
+        public Evts() { SolutionEvents = new SolEvents(); SolutionItemsEvents = new ItemEvents(); MiscFilesEvents = new ItemEvents(); }
         public SolEvents SolutionEvents { get; private set; }
     }
 
     /// <summary>Solution events; the host raises Opened once the solution is loaded.</summary>
     [Face(typeof(SolutionEvents))]
-    public class SolEvents
+    public partial class SolEvents
     {
         public event _dispSolutionEvents_OpenedEventHandler Opened;
 

@@ -24,6 +24,12 @@ namespace VelmeNex.StrataFrame.Host
         private readonly Dictionary<Form, DateTime> _seen = new Dictionary<Form, DateTime>();
         private Timer _watch;
 
+        /// <summary>The IDE's .NET Framework has System.Design's AutoSizeToolboxItem; Mono's lacks it.</summary>
+        static IdeHost()
+        {
+            System.Windows.Forms.Design.AutoSizeToolboxItem.Serve();
+        }
+
         public IdeHost(string solutionFolder)
         {
             Ide = new Ide(solutionFolder);
@@ -53,6 +59,26 @@ namespace VelmeNex.StrataFrame.Host
                 File.Copy(dll, Path.Combine(common, Path.GetFileName(dll)), true);
         }
 
+        /// <summary>The programs the commands launch: their HKLM\SOFTWARE\VelmeNex key and exe name.</summary>
+        public static readonly string[,] Tools =
+        {
+            { "MetaData", "DatabaseDTK.exe" }, { "Messaging", "SFMessaging.exe" }, { "Security", "SecurityMaintenance.exe" },
+            { "ApplicationTheme", "ApplicationThemeEditor.exe" }, { "Licensing", "ActivationClient.exe" }
+        };
+
+        /// <summary>Installs the tools' stand-in (ToolStandIn.exe, next to the host) in a folder under each tool's name, and sets each tool's InstallPath to it.</summary>
+        public static void InstallTools(string folder)
+        {
+            folder = Path.GetFullPath(folder);
+            Directory.CreateDirectory(folder);
+            for (int i = 0; i < Tools.GetLength(0); i++)
+            {
+                File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ToolStandIn.exe"), Path.Combine(folder, Tools[i, 1]), true);
+                using (Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"SOFTWARE\VelmeNex\" + Tools[i, 0]))
+                    key.SetValue("InstallPath", folder);
+            }
+        }
+
         /// <summary>Creates and sites the package (it autoloads with the IDE), which runs its Initialize.</summary>
         public void StartPackage()
         {
@@ -80,6 +106,7 @@ namespace VelmeNex.StrataFrame.Host
             OleMenuCommand command = PackageCommands.Commands.OfType<OleMenuCommand>().First(c => c.CommandID.ID == commandId);
             Query(command);
             command.Invoke();
+            Ide.SaveDocuments();
         }
 
         /// <summary>Connects the add-in as the IDE does: UI setup, then startup, then startup complete, then the solution opens.</summary>
@@ -95,7 +122,12 @@ namespace VelmeNex.StrataFrame.Host
             AddIn.OnStartupComplete(ref custom);
             if (Ide.Solution.IsOpen)
             {
-                try { Ide.Events.SolutionEvents.RaiseOpened(); }
+                try
+                {
+                    Ide.Events.SolutionEvents.RaiseOpened();
+                    Log.WriteLine("solution opened: theme " + StrataFrame.UI.ApplicationTheme.Theme + ", full business object names "
+                        + StrataFrame.Extensibility.ExtensibilityBasics.ShowBusinessObjectFullnames + ", fields alphabetical " + StrataFrame.Extensibility.ExtensibilityBasics.ShowFieldNamesInAlphabeticalOrder);
+                }
                 catch (Exception ex) { Log.WriteLine("Solution opened handler failed: " + ex); }
             }
         }
@@ -119,6 +151,7 @@ namespace VelmeNex.StrataFrame.Host
             bool handled = false;
             QueryStatus(name);
             AddIn.Exec(FullCommandName(name), vsCommandExecOption.vsCommandExecOptionDoDefault, ref varIn, ref varOut, ref handled);
+            Ide.SaveDocuments();
             return handled;
         }
 

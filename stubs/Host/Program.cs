@@ -1,9 +1,12 @@
 // Part of the stand-in for the Visual Studio IDE: the host's command line.
 //   IdeHost.exe <solution folder> [--close-windows <seconds>] <step>...
-// Steps, run in order: package (site the package), addin (connect the add-in), list (the
+// Steps, run in order: tools <folder> (install the launched programs' stand-in there and set
+// their InstallPath values), package (site the package), addin (connect the add-in), list (the
 // package's commands with their query state, and the add-in's commands and menu buttons),
 // invoke <id> (a package command, e.g. 0x109), query <name> and exec <name> (an add-in command,
-// e.g. VersionForm).
+// e.g. VersionForm), template <template folder> <project> <item name> (Add New Item with an item
+// template, e.g. 002_VelmeNexStrataFrame/Templates/GenericBBS), open <file> [<from> <to>] (make a
+// file of the solution the active document, selecting from one "line[,column]" to another).
 using System;
 using System.Globalization;
 using System.Linq;
@@ -17,7 +20,7 @@ namespace VelmeNex.StrataFrame.Host
         {
             if (args.Length < 2)
             {
-                Console.Error.WriteLine("usage: IdeHost.exe <solution folder> [--close-windows <seconds>] (package | addin | list | invoke <id> | query <name> | exec <name>)...");
+                Console.Error.WriteLine("usage: IdeHost.exe <solution folder> [--close-windows <seconds>] (tools <folder> | package | addin | list | invoke <id> | query <name> | exec <name> | template <folder> <project> <item> | open <file> [<from> <to>])...");
                 return 2;
             }
             IdeHost host = new IdeHost(args[0]);
@@ -27,6 +30,7 @@ namespace VelmeNex.StrataFrame.Host
                 {
                     case "--close-windows": host.CloseWindowsAfter = (int)(double.Parse(args[++i], CultureInfo.InvariantCulture) * 1000); break;
                     case "package": host.StartPackage(); break;
+                    case "tools": IdeHost.InstallTools(args[++i]); break;
                     case "addin": host.ConnectAddIn(); break;
                     case "list":
                         host.StartPackage();
@@ -41,7 +45,15 @@ namespace VelmeNex.StrataFrame.Host
                         host.Invoke(id.StartsWith("0x") ? int.Parse(id.Substring(2), NumberStyles.HexNumber) : int.Parse(id));
                         break;
                     case "query": Console.WriteLine(args[i + 1] + ": " + host.QueryStatus(args[++i])); break;
+                    case "template":
+                        host.StartPackage();
+                        foreach (string file in Templates.Run(host.Ide, args[++i], args[++i], args[++i])) Console.WriteLine("added " + file);
+                        break;
                     case "exec": Console.WriteLine(args[i + 1] + " handled: " + host.Exec(args[++i])); break;
+                    case "open":
+                        bool selects = i + 3 < args.Length && Ide.IsPosition(args[i + 2]) && Ide.IsPosition(args[i + 3]);
+                        host.Ide.Open(args[++i], selects ? args[++i] : null, selects ? args[++i] : null);
+                        break;
                     default: Console.Error.WriteLine("unknown step " + args[i]); return 2;
                 }
             }

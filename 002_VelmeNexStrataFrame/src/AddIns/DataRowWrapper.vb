@@ -235,7 +235,7 @@ Namespace AddIns
         Private Shared Sub InsertAtCaret(ByVal txtDoc As TextDocument, ByVal Code As String)
             Dim intCurLoc As Integer = txtDoc.Selection.TopPoint.AbsoluteCharOffset
 
-            txtDoc.Selection.Insert(Code, CInt(vsInsertFlags.vsInsertFlagsContainNewText))
+            txtDoc.Selection.Insert(Code, CInt(vsInsertFlags.vsInsertFlagsCollapseToEnd))
             txtDoc.Selection.MoveToAbsoluteOffset(intCurLoc, True)
             txtDoc.Selection.SmartFormat()
         End Sub

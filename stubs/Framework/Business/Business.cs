@@ -1,6 +1,8 @@
 // Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
 // Stands in for VelmeNex.StrataFrame.Business: the DataTable-backed BusinessLayer base of the
 // business objects and the types its generated subclasses use.
+// The business objects ask for stored procedures (Insert/Update/DeleteUsingStoredProcedure); the
+// store here has none, so Save writes with parameterised INSERT/UPDATE/DELETE statements of its own.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -202,6 +204,7 @@ namespace VelmeNex.StrataFrame.Business
                 {
                     _table = new DataTable(TableName);
                     _table.Columns.AddRange(CreateTableSchema());
+                    _table.ColumnChanged += (s, e) => { if (e.Row == CurrentRow) OnNavigated(); };
                     _view = new DataView(_table);
                 }
                 return _table;
@@ -262,9 +265,15 @@ namespace VelmeNex.StrataFrame.Business
             return false;
         }
 
+        /// <summary>Adds a row: every column gets its empty value and the foreign key the parent's key; then SetDefaultValues.</summary>
         public void Add()
         {
             DataRow row = CurrentDataTable.NewRow();
+            foreach (DataColumn c in CurrentDataTable.Columns) row[c] = EmptyValue(c.DataType);
+            var rel = ParentRelationship as BusinessParentRelationship;
+            if (rel != null && ParentBusinessObject != null && ParentBusinessObject.CurrentRow != null)
+                for (int i = 0; i < rel.ForeignKeyField.Length; i++)
+                    row[rel.ForeignKeyField[i]] = ParentBusinessObject.CurrentRow[rel.ParentPrimaryKeyField[i]];
             CurrentDataTable.Rows.Add(row);
             MoveToRow(row);
             if (SetDefaultValues != null) SetDefaultValues();
@@ -296,21 +305,112 @@ namespace VelmeNex.StrataFrame.Business
         /// <summary>Makes bound controls show the current row again.</summary>
         public void Refresh() { OnNavigated(); }
 
+        /// <summary>
+        /// Checks the required fields and CheckRulesOnCurrentRow on each added or changed row, then
+        /// writes the changes; a row changed in the store since it was read is not overwritten.
+        /// </summary>
         public SaveUndoResult Save()
         {
-            DataTable changes = CurrentDataTable.GetChanges();
-            if (changes == null) return SaveUndoResult.Success;
             _brokenRules.Clear();
-            int keep = _index;
+            if (CurrentDataTable.GetChanges() == null) return SaveUndoResult.Success;
+            int keep = _index, broken = -1;
             for (int i = 0; i < View.Count; i++)
             {
-                if (View[i].Row.RowState == DataRowState.Unchanged) continue;
+                if (View[i].Row.RowState != DataRowState.Added && View[i].Row.RowState != DataRowState.Modified) continue;
+                int before = _brokenRules.Count;
                 _index = i;
                 CheckRequiredFields(View[i].Row);
                 if (CheckRulesOnCurrentRow != null) CheckRulesOnCurrentRow(new CheckRulesEventArgs());
+                if (broken < 0 && _brokenRules.Count > before) broken = i;
             }
-            _index = keep;
-            return _brokenRules.Count > 0 ? SaveUndoResult.FailedValidation : SaveUndoResult.Failed;
+            _index = broken >= 0 ? broken : keep;
+            if (broken >= 0)
+            {
+                OnNavigated();
+                return SaveUndoResult.FailedValidation;
+            }
+            foreach (DataRow row in new List<DataRow>(CurrentDataTable.Select("", "", DataViewRowState.Deleted | DataViewRowState.Added | DataViewRowState.ModifiedCurrent)))
+            {
+                if (row.RowState == DataRowState.Deleted) ExecuteNonQuery(KeyedCommand("DELETE FROM " + TableNameAndSchema, row, false));
+                else if (row.RowState == DataRowState.Added) Insert(row);
+                else if (ExecuteNonQuery(UpdateCommand(row)) == 0)
+                {
+                    AddBrokenRule(PrimaryKeyFields[0], "The record was changed or deleted by someone else since it was read.");
+                    return SaveUndoResult.Failed;
+                }
+                else if (HasVersion) row[RowVersionOrTimestampColumn] = Convert.ToInt32(row[RowVersionOrTimestampColumn]) + 1;
+            }
+            CurrentDataTable.AcceptChanges();
+            OnNavigated();
+            return SaveUndoResult.Success;
+        }
+
+        private bool HasVersion
+        {
+            get { return !string.IsNullOrEmpty(RowVersionOrTimestampColumn) && CurrentDataTable.Columns.Contains(RowVersionOrTimestampColumn); }
+        }
+
+        /// <summary>A single integer key is filled by the store on insert.</summary>
+        private bool StoreFillsKey
+        {
+            get
+            {
+                string[] pk = PrimaryKeyFields;
+                if (pk.Length != 1) return false;
+                Type t = CurrentDataTable.Columns[pk[0]].DataType;
+                return t == typeof(int) || t == typeof(long) || t == typeof(short);
+            }
+        }
+
+        private void Insert(DataRow row)
+        {
+            var cmd = new SqlCommand();
+            var names = new List<string>();
+            var values = new List<string>();
+            foreach (DataColumn c in CurrentDataTable.Columns)
+            {
+                if ((StoreFillsKey && c.ColumnName == PrimaryKeyFields[0]) || Array.IndexOf(FieldsToExcludeFromInsert, c.ColumnName) >= 0) continue;
+                if (HasVersion && c.ColumnName == RowVersionOrTimestampColumn) row[c] = 1;
+                values.Add("@p" + names.Count);
+                cmd.Parameters.AddWithValue(values[names.Count], row[c]);
+                names.Add(c.ColumnName);
+            }
+            cmd.CommandText = "INSERT INTO " + TableNameAndSchema + " ([" + string.Join("], [", names) + "]) VALUES (" + string.Join(", ", values) + ")";
+            object key = DataLayer.DataSources[DataSourceKey].ExecuteInsert(cmd);
+            if (StoreFillsKey) row[PrimaryKeyFields[0]] = key;
+        }
+
+        private SqlCommand UpdateCommand(DataRow row)
+        {
+            var sets = new List<string>();
+            var cmd = KeyedCommand("", row, HasVersion);
+            foreach (DataColumn c in CurrentDataTable.Columns)
+            {
+                if (Array.IndexOf(PrimaryKeyFields, c.ColumnName) >= 0 || Array.IndexOf(FieldsToExcludeFromUpdate, c.ColumnName) >= 0) continue;
+                if (HasVersion && c.ColumnName == RowVersionOrTimestampColumn) sets.Add("[" + c.ColumnName + "] = [" + c.ColumnName + "] + 1");
+                else
+                {
+                    sets.Add("[" + c.ColumnName + "] = @u" + sets.Count);
+                    cmd.Parameters.AddWithValue("@u" + (sets.Count - 1), row[c]);
+                }
+            }
+            cmd.CommandText = "UPDATE " + TableNameAndSchema + " SET " + string.Join(", ", sets) + cmd.CommandText;
+            return cmd;
+        }
+
+        /// <summary>A command whose text is the given statement and a WHERE on the row's original key (and row version).</summary>
+        private SqlCommand KeyedCommand(string statement, DataRow row, bool withVersion)
+        {
+            var cmd = new SqlCommand();
+            var where = new List<string>(PrimaryKeyFields);
+            if (withVersion) where.Add(RowVersionOrTimestampColumn);
+            for (int i = 0; i < where.Count; i++)
+            {
+                cmd.Parameters.AddWithValue("@k" + i, row[where[i], DataRowVersion.Original]);
+                where[i] = "[" + where[i] + "] = @k" + i;
+            }
+            cmd.CommandText = statement + " WHERE " + string.Join(" AND ", where);
+            return cmd;
         }
 
         private void CheckRequiredFields(DataRow row)
@@ -319,9 +419,16 @@ namespace VelmeNex.StrataFrame.Business
             foreach (RequiredField f in RequiredFields)
             {
                 object v = row[f.FieldName];
-                if (v == null || v == DBNull.Value || v.ToString().Trim().Length == 0)
+                if (v == DBNull.Value || v.ToString().Trim().Length == 0 || v.Equals(EmptyValue(v.GetType())))
                     AddBrokenRule(f.FieldName, "This field is required.");
             }
+        }
+
+        /// <summary>The value an added row starts with: "" for text, zero/false for values.</summary>
+        private static object EmptyValue(Type type)
+        {
+            if (type == typeof(string)) return "";
+            return type.IsValueType ? Activator.CreateInstance(type) : DBNull.Value;
         }
 
         /// <summary>Deletes the current row from the database (or only marks it deleted); returns the rows affected.</summary>
@@ -331,19 +438,9 @@ namespace VelmeNex.StrataFrame.Business
             if (row == null) return 0;
             int affected = 1;
             if (!onlyMarkAsDeleted && row.RowState != DataRowState.Added)
-            {
-                var cmd = new SqlCommand();
-                var where = new List<string>();
-                foreach (string pk in PrimaryKeyFields)
-                {
-                    where.Add("[" + pk + "] = @" + pk);
-                    cmd.Parameters.AddWithValue("@" + pk, row[pk, DataRowVersion.Original]);
-                }
-                cmd.CommandText = "DELETE FROM " + TableNameAndSchema + " WHERE " + string.Join(" AND ", where);
-                affected = ExecuteNonQuery(cmd);
-            }
+                affected = ExecuteNonQuery(KeyedCommand("DELETE FROM " + TableNameAndSchema, row, false));
             row.Delete();
-            if (!onlyMarkAsDeleted) row.AcceptChanges();
+            if (!onlyMarkAsDeleted && row.RowState != DataRowState.Detached) row.AcceptChanges();
             _index = Math.Min(_index, Count - 1);
             OnNavigated();
             return affected;

@@ -17,10 +17,20 @@ namespace VelmeNex.StrataFrame.Extensibility
             }
         }
 
+        /// <summary>Whether the value of HKLM\SOFTWARE\VelmeNex is set: a DWORD other than 0, or "1" or "True".</summary>
+        private static bool Flag(string name)
+        {
+            using (RegistryKey key = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\VelmeNex", false))
+            {
+                object value = key == null ? null : key.GetValue(name);
+                return value is int ? (int)value != 0 : value != null && (value.ToString() == "1" || value.ToString().Equals("True", System.StringComparison.OrdinalIgnoreCase));
+            }
+        }
+
         /// <summary>Full path of the application theme editor.</summary>
         public static string GetApplicationThemeFullExePath()
         {
-            return "";
+            return InstalledExe("ApplicationTheme", "ApplicationThemeEditor.exe");
         }
 
         /// <summary>Full path of the messaging editor.</summary>
@@ -44,24 +54,26 @@ namespace VelmeNex.StrataFrame.Extensibility
         /// <summary>Whether the custom add-in is installed.</summary>
         public static bool IsCustomAddInInstalled()
         {
-            return false;
+            return Flag("CustomAddInInstalled");
         }
 
         /// <summary>Whether the thread-safe event add-in is installed.</summary>
         public static bool IsThreadSafeEventInstalled()
         {
-            return false;
+            return Flag("ThreadSafeEventInstalled");
         }
 
         /// <summary>Whether this computer is set up for the framework's own developers.</summary>
         public static bool IsVelmeNexDeveloper()
         {
-            return false;
+            return Flag("VelmeNexDeveloper");
         }
 
-        /// <summary>Starts the licence activation client.</summary>
+        /// <summary>Starts the licence activation client (Licensing's InstallPath), in its own folder.</summary>
         public static void StartActivationClient()
         {
+            string exe = InstalledExe("Licensing", "ActivationClient.exe");
+            System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo { FileName = exe, WorkingDirectory = System.IO.Path.GetDirectoryName(exe) });
         }
     }
 }

@@ -5,6 +5,8 @@
 using System;
 using System.ComponentModel;
 using System.Data;
+using System.Data.SqlClient;
+using System.IO;
 using VelmeNex.StrataFrame.Business;
 
 namespace VelmeNex.StrataFrame.Extensibility.BusinessObjects
@@ -13,6 +15,7 @@ namespace VelmeNex.StrataFrame.Extensibility.BusinessObjects
     {
         public DTEPreferencesBO()
         {
+            SetDefaultValues += () => pref_SolutionName = CurrentSolutionName;
         }
 
         public DTEPreferencesBO(IContainer container) : this()
@@ -23,11 +26,14 @@ namespace VelmeNex.StrataFrame.Extensibility.BusinessObjects
         public override string Database { get { return "StrataFrame"; } }
         public override string TableName { get { return "DTEPreferences"; } }
         public override string TableSchema { get { return "dbo"; } }
+        public override string[] PrimaryKeyFields { get { return new[] { "pref_pk" }; } }
 
         protected override DataColumn[] CreateTableSchema()
         {
             return new[]
             {
+                new DataColumn("pref_pk", typeof(int)),
+                new DataColumn("pref_SolutionName", typeof(string)),
                 new DataColumn("pref_ApplicationTheme", typeof(int)),
                 new DataColumn("pref_CustomThemeFullName", typeof(string)),
                 new DataColumn("pref_Db2ProviderName", typeof(string)),
@@ -39,6 +45,27 @@ namespace VelmeNex.StrataFrame.Extensibility.BusinessObjects
         /// <summary>Loads the preferences row of the solution open in the IDE.</summary>
         public void FillBySolutionName()
         {
+            var cmd = new SqlCommand("SELECT * FROM " + TableNameAndSchema + " WHERE [pref_SolutionName] = @name");
+            cmd.Parameters.AddWithValue("@name", CurrentSolutionName);
+            FillDataTable(cmd);
+        }
+
+        /// <summary>The name of the solution open in the IDE (its file name without extension), or "" when none is.</summary>
+        public static string CurrentSolutionName
+        {
+            get
+            {
+                EnvDTE80.DTE2 dte = ExtensibilityBasics.GetCurrentDTE();
+                string file = dte == null || dte.Solution == null ? "" : dte.Solution.FullName;
+                return string.IsNullOrEmpty(file) ? "" : Path.GetFileNameWithoutExtension(file);
+            }
+        }
+
+        /// <summary>The solution the row belongs to; an added row takes the open solution's name.</summary>
+        public string pref_SolutionName
+        {
+            get { return GetField("pref_SolutionName", ""); }
+            set { SetField("pref_SolutionName", value); }
         }
 
         /// <summary>The stored ApplicationThemeName, as its Integer value.</summary>

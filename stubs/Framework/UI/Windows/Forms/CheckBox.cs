@@ -7,19 +7,37 @@ using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
-    public class CheckBox : SWF.CheckBox
+    public class CheckBox : SWF.CheckBox, IBusinessBound
     {
+        private readonly FieldBinding Binding;
+
+        public CheckBox()
+        {
+            Binding = new FieldBinding(this, () => Checked, v => Checked = v is bool && (bool)v);
+            CheckedChanged += (s, e) => Binding.ControlChanged();
+        }
+
         /// <summary>The form the check box sits on.</summary>
         [DefaultValue(null)]
         public SWF.ContainerControl ParentContainer { get; set; }
 
         /// <summary>The business object whose current row the check box shows.</summary>
         [DefaultValue(null)]
-        public BusinessLayer BusinessObject { get; set; }
+        public BusinessLayer BusinessObject
+        {
+            get { return Binding.BusinessObject; }
+            set { Binding.BusinessObject = value; }
+        }
 
         /// <summary>The name of the business object's property Checked is bound to.</summary>
         [DefaultValue("")]
-        public string BindingField { get; set; } = "";
+        public string BindingField
+        {
+            get { return Binding.Field; }
+            set { Binding.Field = value; }
+        }
+
+        FieldBinding IBusinessBound.Binding { get { return Binding; } }
 
         /// <summary>Whether the BusinessObject has been looked at by the designer.</summary>
         [DefaultValue(false)]

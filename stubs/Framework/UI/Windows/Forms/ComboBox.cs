@@ -9,8 +9,16 @@ using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
-    public class ComboBox : SWF.ComboBox
+    public class ComboBox : SWF.ComboBox, IBusinessBound
     {
+        private readonly FieldBinding Binding;
+
+        public ComboBox()
+        {
+            Binding = new FieldBinding(this, () => SelectedValue, ShowValue);
+            SelectedValueChanged += (s, e) => Binding.ControlChanged();
+        }
+
         public delegate void ParentFormLoadingEventHandler();
 
         /// <summary>Raised when the host form (ParentContainer) loads.</summary>
@@ -33,15 +41,41 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
 
         /// <summary>The business object whose current row the combo box shows.</summary>
         [DefaultValue(null)]
-        public BusinessLayer BusinessObject { get; set; }
+        public BusinessLayer BusinessObject
+        {
+            get { return Binding.BusinessObject; }
+            set { Binding.BusinessObject = value; }
+        }
 
         /// <summary>The name of the business object's property SelectedValue is bound to.</summary>
         [DefaultValue("")]
-        public string BindingField { get; set; } = "";
+        public string BindingField
+        {
+            get { return Binding.Field; }
+            set { Binding.Field = value; }
+        }
+
+        FieldBinding IBusinessBound.Binding { get { return Binding; } }
 
         /// <summary>Whether the BusinessObject has been looked at by the designer.</summary>
         [DefaultValue(false)]
         public bool BusinessObjectEvaluated { get; set; }
+
+        /// <summary>Selects the item whose value is the field's (none when no item has it).</summary>
+        private void ShowValue(object value)
+        {
+            int index = -1;
+            for (int i = 0; i < Items.Count && index < 0; i++)
+                if (FieldBinding.SameValue(FilterItemOnProperty(Items[i], ValueMember), value)) index = i;
+            SelectedIndex = index;
+        }
+
+        /// <summary>A new list does not write its first item into the field; the field's value is shown instead.</summary>
+        protected override void OnDataSourceChanged(EventArgs e)
+        {
+            Binding.Quietly(() => base.OnDataSourceChanged(e));
+            Binding.Show();
+        }
 
         private void ParentForm_Load(object sender, EventArgs e)
         {

@@ -2,7 +2,10 @@
 // Stands in for VelmeNex.StrataFrame.UI.Windows.Forms.StandardForm, the form base that owns the
 // business objects placed on it: it saves or undoes them, shows their broken rules through an
 // ErrorProvider and remembers its size and position under a registry key.
+using System;
+using System.Collections.Generic;
 using System.ComponentModel;
+using System.Reflection;
 using VelmeNex.StrataFrame.Business;
 using VelmeNex.StrataFrame.Data;
 using SWF = System.Windows.Forms;
@@ -11,6 +14,8 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
     public class StandardForm : SWF.Form
     {
+        private readonly SWF.ErrorProvider _errors = new SWF.ErrorProvider();
+
         public StandardForm()
         {
         }
@@ -35,16 +40,65 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         [DefaultValue(true)]
         public bool RememberFormMaximizedState { get; set; } = true;
 
-        /// <summary>Checks and saves the business objects of the form.</summary>
+        /// <summary>Checks and saves the business objects of the form; a broken rule is shown next to its bound control.</summary>
         public SaveUndoResult Save()
         {
+            _errors.Clear();
+            _errors.BlinkStyle = ErrorProviderBlinkStyle;
+            foreach (BusinessLayer bo in BusinessObjects)
+            {
+                SaveUndoResult result = bo.Save();
+                if (result == SaveUndoResult.Success) continue;
+                foreach (IBusinessBound c in BoundControls(Controls))
+                    foreach (KeyValuePair<string, string> rule in bo.BrokenRules)
+                        if (c.Binding.BusinessObject == bo && c.Binding.Field == rule.Key)
+                        {
+                            _errors.SetIconAlignment(c.Binding.Control, ErrorProviderIconAlignment);
+                            _errors.SetError(c.Binding.Control, rule.Value);
+                        }
+                return result;
+            }
             return SaveUndoResult.Success;
         }
 
         /// <summary>Reverts the unsaved edits of the business objects of the form.</summary>
         public SaveUndoResult Undo()
         {
+            _errors.Clear();
+            foreach (BusinessLayer bo in BusinessObjects) bo.Undo();
             return SaveUndoResult.Success;
+        }
+
+        /// <summary>The business objects raise ParentFormLoading before the form's Load handlers run.</summary>
+        protected override void OnLoad(EventArgs e)
+        {
+            foreach (BusinessLayer bo in BusinessObjects) bo.RaiseParentFormLoading();
+            base.OnLoad(e);
+        }
+
+        /// <summary>The business objects placed on this form (held in its fields, with the form as ParentContainer).</summary>
+        private List<BusinessLayer> BusinessObjects
+        {
+            get
+            {
+                var list = new List<BusinessLayer>();
+                for (Type t = GetType(); t != typeof(StandardForm); t = t.BaseType)
+                    foreach (FieldInfo f in t.GetFields(BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.DeclaredOnly))
+                    {
+                        var bo = typeof(BusinessLayer).IsAssignableFrom(f.FieldType) ? (BusinessLayer)f.GetValue(this) : null;
+                        if (bo != null && bo.ParentContainer == this && !list.Contains(bo)) list.Add(bo);
+                    }
+                return list;
+            }
+        }
+
+        private static IEnumerable<IBusinessBound> BoundControls(SWF.Control.ControlCollection controls)
+        {
+            foreach (SWF.Control c in controls)
+            {
+                if (c is IBusinessBound) yield return (IBusinessBound)c;
+                foreach (IBusinessBound inner in BoundControls(c.Controls)) yield return inner;
+            }
         }
     }
 }

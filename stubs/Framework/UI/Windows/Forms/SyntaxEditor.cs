@@ -16,19 +16,37 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         VisualBasic
     }
 
-    public class SyntaxEditor : SWF.RichTextBox
+    public class SyntaxEditor : SWF.RichTextBox, IBusinessBound
     {
+        private readonly FieldBinding Binding;
+
+        public SyntaxEditor()
+        {
+            Binding = new FieldBinding(this, () => Text, v => Text = v == null ? "" : v.ToString());
+            TextChanged += (s, e) => Binding.ControlChanged();
+        }
+
         /// <summary>The language whose syntax is coloured.</summary>
         [DefaultValue(SyntaxEditorLanguage.CSharp)]
         public SyntaxEditorLanguage SyntaxLanguage { get; set; } = SyntaxEditorLanguage.CSharp;
 
         /// <summary>The business object whose current row the editor shows.</summary>
         [DefaultValue(null)]
-        public BusinessLayer BusinessObject { get; set; }
+        public BusinessLayer BusinessObject
+        {
+            get { return Binding.BusinessObject; }
+            set { Binding.BusinessObject = value; }
+        }
 
         /// <summary>The name of the business object's property the text is bound to.</summary>
         [DefaultValue("")]
-        public string BindingField { get; set; } = "";
+        public string BindingField
+        {
+            get { return Binding.Field; }
+            set { Binding.Field = value; }
+        }
+
+        FieldBinding IBusinessBound.Binding { get { return Binding; } }
 
         /// <summary>Whether the BusinessObject has been looked at by the designer.</summary>
         [DefaultValue(false)]

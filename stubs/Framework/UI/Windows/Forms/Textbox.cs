@@ -7,15 +7,33 @@ using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
-    public class Textbox : SWF.TextBox
+    public class Textbox : SWF.TextBox, IBusinessBound
     {
+        private readonly FieldBinding Binding;
+
+        public Textbox()
+        {
+            Binding = new FieldBinding(this, () => Text, v => Text = v == null ? "" : v.ToString());
+            TextChanged += (s, e) => Binding.ControlChanged();
+        }
+
         /// <summary>The business object whose current row the text box shows.</summary>
         [DefaultValue(null)]
-        public BusinessLayer BusinessObject { get; set; }
+        public BusinessLayer BusinessObject
+        {
+            get { return Binding.BusinessObject; }
+            set { Binding.BusinessObject = value; }
+        }
 
         /// <summary>The name of the business object's property the text is bound to.</summary>
         [DefaultValue("")]
-        public string BindingField { get; set; } = "";
+        public string BindingField
+        {
+            get { return Binding.Field; }
+            set { Binding.Field = value; }
+        }
+
+        FieldBinding IBusinessBound.Binding { get { return Binding; } }
 
         /// <summary>Whether the BusinessObject has been looked at by the designer.</summary>
         [DefaultValue(false)]

@@ -9,8 +9,12 @@ using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
-    public class WizardControl : SWF.UserControl
+    public class WizardControl : SWF.UserControl, ISupportInitialize
     {
+        /// <summary>The designer brackets its settings with BeginInit/EndInit; nothing waits for them.</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         public delegate void CancelClickedEventHandler();
         public delegate void FinishClickedEventHandler();
 

@@ -8,8 +8,12 @@ using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
 {
-    public class WizardPage : SWF.Panel
+    public class WizardPage : SWF.Panel, ISupportInitialize
     {
+        /// <summary>The designer brackets its settings with BeginInit/EndInit; nothing waits for them.</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         public delegate void BackClickedEventHandler(NextBackEventArgs e);
         public delegate void NextClickedEventHandler(NextBackEventArgs e);
         public delegate void PageActivatedEventHandler(PageEventArgs e);
