@@ -18,6 +18,11 @@ Public Class ProjectDialogTests
 
     <Fact>
     Public Sub TheDialogSavesWhatIsTypedAndShowsItAgain()
+        ' On the IDE's one UI thread, as every window of the tests.
+        Host.UiThread.Run(AddressOf SaveAndShowAgain)
+    End Sub
+
+    Private Shared Sub SaveAndShowAgain()
         Dim Pk As Integer
         Using Dialog As New PartialClassBuilderProjectDialog(-1)
             ' An empty name is refused and the dialog keeps its row.

@@ -305,9 +305,10 @@ namespace VelmeNex.StrataFrame.Data
             }
         }
 
+        /// <summary>The unopened connection to this source's store, which is a SQLite file here.</summary>
         public override DbConnection CreateBlankDbConnection()
         {
-            return new SqlConnection(ConnectionString);
+            return new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = StoreFile, FailIfMissing = true }.ToString());
         }
 
         public override DataTable GetDataTable(DbCommand command)
@@ -353,7 +354,7 @@ namespace VelmeNex.StrataFrame.Data
         private T Run<T>(DbCommand command, Func<SqliteCommand, T> run)
         {
             Log(command);
-            using (var cn = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = StoreFile, FailIfMissing = true }.ToString()))
+            using (var cn = (SqliteConnection)CreateBlankDbConnection())
             {
                 cn.Open();
                 using (var fk = new SqliteCommand("PRAGMA foreign_keys = ON", cn)) fk.ExecuteNonQuery();

@@ -2,7 +2,8 @@
 // Stands in for VelmeNex.StrataFrame.Extensibility.ExtensibilityBasics, the framework's IDE
 // integration: it keeps the package and automation object it was started with, checks the
 // framework licence, finds the business objects and types of the open solution (in its projects'
-// built and referenced assemblies), and holds the solution's display preferences.
+// source files, read through the IDE, and in their built and referenced assemblies), and holds the
+// solution's display preferences.
 using System;
 using System.Collections.Generic;
 using System.IO;
