@@ -7,11 +7,11 @@ Imports VelmeNex.StrataFrame.Business.Builders
 ''' </summary>
 Public Class GeneratorTests
 
-    Private Shared Function CustomerParameters(ByVal Language As CodeLanguage) As PartialClassBuildParameters
+    Private Shared Function CustomerParameters(ByVal Language As CodeLanguage, Optional ByVal NameTrim As PropertyTrimOptions = PropertyTrimOptions.None) As PartialClassBuildParameters
         Dim Fields As New DataTable("Fields")
         Fields.Columns.AddRange(PartialClassBuilderDialog.CreateFieldsTableSchema())
         Fields.Rows.Add(New Object() {"cust_pk", "Key", "", 0, 0, True, 4, "", False, "", "System.Int32", CInt(SqlDbType.Int), False, "", 0, 0, False, "", False, "cust_pk", False})
-        Fields.Rows.Add(New Object() {"cust_name", "Name", "", 0, 1, False, 50, "", False, "", "System.String", CInt(SqlDbType.VarChar), False, "", 0, 0, True, "", False, "cust_name", False})
+        Fields.Rows.Add(New Object() {"cust_name", "Name", "", 0, 1, False, 50, "", False, "", "System.String", CInt(SqlDbType.VarChar), False, "", 0, CInt(NameTrim), True, "", False, "cust_name", False})
 
         Dim Parameters As New PartialClassBuildParameters With {
             .ClassName = "CustomerBO", .NamespaceName = "Sales", .Database = "Shop",
@@ -33,6 +33,26 @@ Public Class GeneratorTests
         Assert.Contains("Public Property [cust_pk]() As System.Int32", Code)
         Assert.Contains("Public ReadOnly Property [cust_name]() As System.String", Code)
         Assert.Contains("""Customers""", Code)
+    End Sub
+
+    <Fact>
+    Public Sub TrimAndEventOptionsShapeTheFieldProperties()
+        Dim Parameters As PartialClassBuildParameters = CustomerParameters(CodeLanguage.VB, PropertyTrimOptions.TrimLeftAndRight)
+        Parameters.ChangedEvents = FieldEventsOptions.UniqueEventForEachProperty
+        Parameters.AccessingEvents = FieldEventsOptions.SingleEventForAllProperties
+        Dim VB As String = New PartialClassCodeGeneratorVB(Parameters).GeneratePartialClass()
+        Parameters.Language = CodeLanguage.CSharp
+        Dim CS As String = New PartialClassCodeGeneratorCS(Parameters).GeneratePartialClass()
+
+        Assert.Contains("CType(Me.CurrentRow.Item(""cust_name""), System.String).Trim()", VB)
+        Assert.Contains("((System.String) this.CurrentRow[""cust_name""]).Trim()", CS)
+        Assert.Contains("Me.OnFieldPropertyAccessing(Me, e)", VB)
+        Assert.Contains("this.OnFieldPropertyAccessing(this, e);", CS)
+        Assert.Contains("Public Custom Event cust_pkChanged As System.EventHandler", VB)
+        Assert.Contains("public event System.EventHandler cust_pkChanged", CS)
+        ' The read-only field gets no setter, so it raises no Changed event.
+        Assert.DoesNotContain("cust_nameChanged", VB)
+        Assert.DoesNotContain("cust_nameChanged", CS)
     End Sub
 
     <Fact>
