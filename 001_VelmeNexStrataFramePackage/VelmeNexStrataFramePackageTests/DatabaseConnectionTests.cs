@@ -14,19 +14,6 @@ namespace VelmeNex.StrataFrame.Package.Tests
     /// <summary>J6 Database Connection through its package command, on a store made from the schema file.</summary>
     public class DatabaseConnectionTests
     {
-        /// <summary>Makes "StrataFrame.db" in a new folder from the add-in's schema file, through the data layer.</summary>
-        private static string CreateStoreFolder()
-        {
-            string folder = Path.Combine(Path.GetTempPath(), "sfstore-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(folder);
-            File.WriteAllBytes(Path.Combine(folder, "StrataFrame.db"), new byte[0]);
-            var store = new SqlDataSourceItem("schema", "Data Source=" + folder + ";Initial Catalog=StrataFrame");
-            string schema = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StrataFrameStore.sql"));
-            foreach (string statement in schema.Split(';'))
-                if (statement.Contains("CREATE")) store.GetDataTable(new SqlCommand(statement));
-            return folder;
-        }
-
         /// <summary>Fills in the connection dialog once it is open and presses OK.</summary>
         private static void AnswerConnectionDialog(string folder)
         {
@@ -49,7 +36,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
         [Fact]
         public void DatabaseConnectionSetsTheStoreAndAddsTheInternalSource()
         {
-            string folder = CreateStoreFolder();
+            string folder = TestSupport.CreateStoreFolder();
             // The required data source, as the package start declares it.
             ConnectionManager.ApplicationKey = "StrataFrameDataStoreTests";
             ConnectionManager.AddRequiredDataSourceItem("", "SQL Connection", DataSourceTypeOptions.SqlServer, "StrataFrame",

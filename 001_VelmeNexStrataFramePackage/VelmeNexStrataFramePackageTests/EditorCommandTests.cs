@@ -24,9 +24,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
     public sealed class EditorSession : IDisposable
     {
         private static readonly string[] Gates = { "CustomAddInInstalled", "ThreadSafeEventInstalled", "VelmeNexDeveloper" };
-        private readonly FieldInfo[] _statics = typeof(VelmeNex_StrataFrame_PackagePackage).Assembly.GetType("VelmeNex.StrataFrame.Package.VSIntegrationHelper")
-            .GetFields(BindingFlags.NonPublic | BindingFlags.Static);
-        private readonly object[] _previous;
+        private readonly PackageIdeScope _packageIde;
 
         public EditorSession()
         {
@@ -44,8 +42,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
                 "Public Class SerializationHelper\n    Private Shared Sub RegisterTypes()\n        Register(New System.Guid(\"00000000-0000-0000-0000-000000000001\"), GetType(Shop.Order))\n    End Sub\nEnd Class\n");
             using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"SOFTWARE\VelmeNex"))
                 foreach (string gate in Gates) key.SetValue(gate, 1);
-            _previous = _statics.Select(f => f.GetValue(null)).ToArray();
-            foreach (FieldInfo f in _statics) f.SetValue(null, null);
+            _packageIde = new PackageIdeScope();
             Run(() =>
             {
                 Host = new IdeHost(Folder) { Log = TextWriter.Null };
@@ -114,7 +111,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
 
         public void Dispose()
         {
-            for (int i = 0; i < _statics.Length; i++) _statics[i].SetValue(null, _previous[i]);
+            _packageIde.Dispose();
             using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"SOFTWARE\VelmeNex"))
                 foreach (string gate in Gates) key.DeleteValue(gate, false);
             Directory.Delete(Folder, true);

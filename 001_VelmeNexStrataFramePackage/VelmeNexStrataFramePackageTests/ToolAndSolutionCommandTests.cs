@@ -38,9 +38,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
         private const string SavedConnectionKey = @"Software\VelmeNex\StrataFrame\Connections\StrataFrameDataStore";
         private readonly object[] _installPaths = new object[IdeHost.Tools.GetLength(0)];
         private readonly object _savedConnection;
-        private readonly FieldInfo[] _statics = typeof(VelmeNex_StrataFrame_PackagePackage).Assembly.GetType("VelmeNex.StrataFrame.Package.VSIntegrationHelper")
-            .GetFields(BindingFlags.NonPublic | BindingFlags.Static);
-        private readonly object[] _previous;
+        private readonly PackageIdeScope _packageIde;
 
         public ToolsSession()
         {
@@ -57,11 +55,10 @@ namespace VelmeNex.StrataFrame.Package.Tests
             using (RegistryKey key = Registry.CurrentUser.CreateSubKey(SavedConnectionKey))
             {
                 _savedConnection = key.GetValue("DataSource_");
-                key.SetValue("DataSource_", "Data Source=" + CreateStoreFolder() + ";Initial Catalog=StrataFrame");
+                key.SetValue("DataSource_", "Data Source=" + TestSupport.CreateStoreFolder() + ";Initial Catalog=StrataFrame");
             }
             // The package keeps the first IDE of the process (one IDE a process); this session's is made the one.
-            _previous = _statics.Select(f => f.GetValue(null)).ToArray();
-            foreach (FieldInfo f in _statics) f.SetValue(null, null);
+            _packageIde = new PackageIdeScope();
             UiThread.Run(() =>
             {
                 Host = new IdeHost(Folder) { CloseWindowsAfter = 300, Log = TextWriter.Null };
@@ -73,18 +70,6 @@ namespace VelmeNex.StrataFrame.Package.Tests
         public string ToolsFolder { get { return Path.Combine(Folder, "tools"); } }
         public IdeHost Host { get; private set; }
 
-        /// <summary>Makes "StrataFrame.db" in a new folder from the add-in's schema file, through the data layer.</summary>
-        private static string CreateStoreFolder()
-        {
-            string folder = Path.Combine(Path.GetTempPath(), "sfstore-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(folder);
-            File.WriteAllBytes(Path.Combine(folder, "StrataFrame.db"), new byte[0]);
-            var store = new SqlDataSourceItem("schema", "Data Source=" + folder + ";Initial Catalog=StrataFrame");
-            foreach (string statement in File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StrataFrameStore.sql")).Split(';'))
-                if (statement.Contains("CREATE")) store.GetDataTable(new SqlCommand(statement));
-            return folder;
-        }
-
         /// <summary>Connects the add-in once, as the host does; the tests that are about the connection itself connect it again.</summary>
         public void EnsureAddIn()
         {
@@ -93,7 +78,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
 
         public void Dispose()
         {
-            for (int i = 0; i < _statics.Length; i++) _statics[i].SetValue(null, _previous[i]);
+            _packageIde.Dispose();
             for (int i = 0; i < _installPaths.Length; i++)
                 using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"SOFTWARE\VelmeNex\" + IdeHost.Tools[i, 0]))
                     if (_installPaths[i] == null) key.DeleteValue("InstallPath", false); else key.SetValue("InstallPath", _installPaths[i]);

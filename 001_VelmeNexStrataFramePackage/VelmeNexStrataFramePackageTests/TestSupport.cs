@@ -1,0 +1,46 @@
+using System;
+using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using VelmeNex.StrataFrame.Data;
+
+namespace VelmeNex.StrataFrame.Package.Tests
+{
+    internal static class TestSupport
+    {
+        /// <summary>Makes "StrataFrame.db" in a new folder from the add-in's schema file, through the data layer.</summary>
+        public static string CreateStoreFolder()
+        {
+            string folder = Path.Combine(Path.GetTempPath(), "sfstore-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(folder);
+            File.WriteAllBytes(Path.Combine(folder, "StrataFrame.db"), new byte[0]);
+            var store = new SqlDataSourceItem("schema", "Data Source=" + folder + ";Initial Catalog=StrataFrame");
+            foreach (string statement in File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StrataFrameStore.sql")).Split(';'))
+                if (statement.Contains("CREATE")) store.GetDataTable(new SqlCommand(statement));
+            return folder;
+        }
+    }
+
+    /// <summary>
+    /// The package keeps the IDE it finds first in statics (one IDE a process): a session makes its
+    /// own IDE the one the package finds, and gives the previous one back when it ends.
+    /// </summary>
+    internal sealed class PackageIdeScope : IDisposable
+    {
+        private readonly FieldInfo[] _statics = typeof(VelmeNex_StrataFrame_PackagePackage).Assembly.GetType("VelmeNex.StrataFrame.Package.VSIntegrationHelper")
+            .GetFields(BindingFlags.NonPublic | BindingFlags.Static);
+        private readonly object[] _previous;
+
+        public PackageIdeScope()
+        {
+            _previous = _statics.Select(f => f.GetValue(null)).ToArray();
+            foreach (FieldInfo f in _statics) f.SetValue(null, null);
+        }
+
+        public void Dispose()
+        {
+            for (int i = 0; i < _statics.Length; i++) _statics[i].SetValue(null, _previous[i]);
+        }
+    }
+}
