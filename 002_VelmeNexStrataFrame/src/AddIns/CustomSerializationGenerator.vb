@@ -175,39 +175,8 @@ Namespace AddIns
             sb.Append(Indent).Append("#Region "" ").Append(INTERFACE_NAME).Append(" """).Append(NewLine)
             sb.Append(NewLine)
 
-            ' Serialize
-            sb.Append(Indent).Append("''' <summary>").Append(NewLine)
-            sb.Append(Indent).Append("''' Writes the fields of this object to the writer, in declaration order.").Append(NewLine)
-            sb.Append(Indent).Append("''' </summary>").Append(NewLine)
-            sb.Append(Indent).Append(GetDeclaration("Serialize", "writer As System.IO.BinaryWriter", Style)).Append(NewLine)
-            If Style = MemberStyle.Overriding Then
-                sb.Append(body).Append("MyBase.Serialize(writer)").Append(NewLine)
-            End If
-            If needsFormatter Then
-                sb.Append(body).Append("Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()").Append(NewLine)
-            End If
-            For Each ln As String In writeLines
-                sb.Append(body).Append(ln).Append(NewLine)
-            Next
-            sb.Append(Indent).Append("End Sub").Append(NewLine)
-            sb.Append(NewLine)
-
-            ' Deserialize
-            sb.Append(Indent).Append("''' <summary>").Append(NewLine)
-            sb.Append(Indent).Append("''' Reads the fields of this object back from the reader, in the order Serialize wrote them.").Append(NewLine)
-            sb.Append(Indent).Append("''' </summary>").Append(NewLine)
-            sb.Append(Indent).Append(GetDeclaration("Deserialize", "reader As System.IO.BinaryReader", Style)).Append(NewLine)
-            If Style = MemberStyle.Overriding Then
-                sb.Append(body).Append("MyBase.Deserialize(reader)").Append(NewLine)
-            End If
-            If needsFormatter Then
-                sb.Append(body).Append("Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()").Append(NewLine)
-            End If
-            For Each ln As String In readLines
-                sb.Append(body).Append(ln).Append(NewLine)
-            Next
-            sb.Append(Indent).Append("End Sub").Append(NewLine)
-            sb.Append(NewLine)
+            AppendMember(sb, "Writes the fields of this object to the writer, in declaration order.", "Serialize", "writer", "System.IO.BinaryWriter", Style, needsFormatter, writeLines, Indent, body, NewLine)
+            AppendMember(sb, "Reads the fields of this object back from the reader, in the order Serialize wrote them.", "Deserialize", "reader", "System.IO.BinaryReader", Style, needsFormatter, readLines, Indent, body, NewLine)
 
             sb.Append(Indent).Append("#End Region").Append(NewLine)
             sb.Append(NewLine)
@@ -218,6 +187,28 @@ Namespace AddIns
         ''' <summary>
         ''' "Public [Overridable|Overrides] Sub Name(ByVal param) [Implements ICustomSerializable.Name]"
         ''' </summary>
+        ''' <summary>
+        ''' Appends one generated member: its summary, declaration, the MyBase call when it overrides,
+        ''' the formatter when a field needs it, and its lines.
+        ''' </summary>
+        Private Shared Sub AppendMember(ByVal sb As Text.StringBuilder, ByVal Summary As String, ByVal Name As String, ByVal ParameterName As String, ByVal ParameterType As String, ByVal Style As MemberStyle, ByVal needsFormatter As Boolean, ByVal lines As List(Of String), ByVal Indent As String, ByVal body As String, ByVal NewLine As String)
+            sb.Append(Indent).Append("''' <summary>").Append(NewLine)
+            sb.Append(Indent).Append("''' ").Append(Summary).Append(NewLine)
+            sb.Append(Indent).Append("''' </summary>").Append(NewLine)
+            sb.Append(Indent).Append(GetDeclaration(Name, ParameterName & " As " & ParameterType, Style)).Append(NewLine)
+            If Style = MemberStyle.Overriding Then
+                sb.Append(body).Append("MyBase.").Append(Name).Append("(").Append(ParameterName).Append(")").Append(NewLine)
+            End If
+            If needsFormatter Then
+                sb.Append(body).Append("Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()").Append(NewLine)
+            End If
+            For Each ln As String In lines
+                sb.Append(body).Append(ln).Append(NewLine)
+            Next
+            sb.Append(Indent).Append("End Sub").Append(NewLine)
+            sb.Append(NewLine)
+        End Sub
+
         Private Shared Function GetDeclaration(ByVal Name As String, ByVal Parameter As String, ByVal Style As MemberStyle) As String
             Select Case Style
                 Case MemberStyle.ImplementingOverridable
