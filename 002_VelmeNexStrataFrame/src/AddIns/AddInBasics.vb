@@ -35,6 +35,19 @@ Namespace AddIns
             Return True
         End Function
 
+        ''' <summary>
+        ''' The text of the active document, or Nothing after telling the user that the command needs an
+        ''' open document.
+        ''' </summary>
+        Friend Shared Function GetActiveTextDocument(ByVal DteObject As EnvDTE80.DTE2) As EnvDTE.TextDocument
+            If DteObject.ActiveDocument IsNot Nothing Then
+                Dim txtDoc As EnvDTE.TextDocument = CType(DteObject.ActiveDocument.Object("TextDocument"), EnvDTE.TextDocument)
+                If txtDoc IsNot Nothing Then Return txtDoc
+            End If
+            MsgBox("You must have a document open to invoke this command.")
+            Return Nothing
+        End Function
+
 #End Region
 
 #Region " Private Methods "

@@ -108,15 +108,8 @@ Namespace AddIns
         End Sub
 
         Private Shared Sub GenerateInternal(ByVal DteObject As DTE2, ByVal UpdateHelper As Boolean, ByVal Style As MemberStyle)
-            Dim txtDoc As TextDocument = Nothing
-
-            If DteObject.ActiveDocument IsNot Nothing Then
-                txtDoc = CType(DteObject.ActiveDocument.Object("TextDocument"), TextDocument)
-            End If
-            If txtDoc Is Nothing Then
-                MsgBox("You must have a document open to invoke this command.")
-                Return
-            End If
+            Dim txtDoc As TextDocument = AddInBasics.GetActiveTextDocument(DteObject)
+            If txtDoc Is Nothing Then Return
 
             Dim fullText As String = txtDoc.StartPoint.CreateEditPoint().GetText(txtDoc.EndPoint)
             Dim newLine As String = GetNewLine(fullText)

@@ -44,15 +44,8 @@ Namespace AddIns
 #Region " Private Methods "
 
         Private Shared Sub CreateDataRowWrapperInternal(ByVal DteObject As DTE2)
-            Dim txtDoc As TextDocument = Nothing
-
-            If DteObject.ActiveDocument IsNot Nothing Then
-                txtDoc = CType(DteObject.ActiveDocument.Object("TextDocument"), TextDocument)
-            End If
-            If txtDoc Is Nothing Then
-                MsgBox("You must have a document open to invoke this command.")
-                Return
-            End If
+            Dim txtDoc As TextDocument = AddInBasics.GetActiveTextDocument(DteObject)
+            If txtDoc Is Nothing Then Return
 
             Using dlg As New DataRowWrapperDialog(DteObject)
                 If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
