@@ -143,17 +143,25 @@ namespace VelmeNex.StrataFrame.Package.Tests
         [Fact]
         public void GenericBBSAddsTheReportingBOAndItsBBSInTheNamespace()
         {
+            bool okForNoNamespace = true, okForNamespace = false;
             var added = _session.AddItem("GenericBBS", "Projects", form =>
             {
                 if (!Loaded(form, "cboBusiness")) return false;
+                Button ok = WizardSession.Find<Button>(form, "cmdOK");
                 WizardSession.Find<ComboBox>(form, "cboBusiness").SelectedValue = WizardSession.BO + "DTEprojectsBO";
                 WizardSession.Find<CheckBox>(form, "chkBBS").Checked = true;
                 WizardSession.Find<CheckBox>(form, "chkReportBO").Checked = true;
                 WizardSession.Find<CheckBox>(form, "chkNamespace").Checked = true;
+                WizardSession.Find<TextBox>(form, "txtNamespace").Text = "";
+                okForNoNamespace = ok.Enabled;
                 WizardSession.Find<TextBox>(form, "txtNamespace").Text = "Reports.Billing";
-                WizardSession.Find<Button>(form, "cmdOK").PerformClick();
+                okForNamespace = ok.Enabled;
+                if (ok.Enabled) ok.PerformClick(); else form.Close();
                 return true;
             });
+
+            Assert.False(okForNoNamespace);
+            Assert.True(okForNamespace);
 
             Assert.Equal(new[] { "DTEprojectsBOBBS.vb", "DTEprojectsBO.vb" }, added.Select(a => a[0]));
             Assert.Contains("Namespace Reports.Billing", added[0][1]);
@@ -227,7 +235,8 @@ namespace VelmeNex.StrataFrame.Package.Tests
             Assert.Equal("SalesListing.vb", added[0][0]);
             Assert.Contains("Namespace Reports.Sales", code);
             Assert.Contains("Public Class SalesListing", code);
-            Assert.Contains("Private _Customer As New CustomerBBS()", code);
+            Assert.Contains("\n        Private _Customer As New CustomerBBS()", code);
+            Assert.Contains("\n        ''' <summary>", code);
             Assert.Contains("Public Property Customer() As CustomerBBS", code);
             Assert.DoesNotContain("Order", code);
         }

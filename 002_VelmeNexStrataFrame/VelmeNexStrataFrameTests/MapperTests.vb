@@ -244,9 +244,10 @@ Public Class MapperTests
               "VALUES (" & Item & ", 'cust_name', 1, 2, 3, 0, '""(none)""', '', '', '', '', ''), (" & Item & ", 'cust_since', 0, 1, 0, 1, '', '', '', '', '', '')")
         Dim VB As String = New Business.Builders.PartialClassCodeGeneratorVB(CustomersParameters(Item, System.Management.CodeLanguage.VB)).GeneratePartialClass()
         Dim CS As String = New Business.Builders.PartialClassCodeGeneratorCS(CustomersParameters(Item, System.Management.CodeLanguage.CSharp)).GeneratePartialClass()
-        ' The meta-data's key, types and lengths; cust_name serialized and returning its alternate on
-        ' null, cust_since read-only and a nullable generic.
-        Assert.Contains("New DataColumn(""cust_since"", GetType(System.DateTime)", VB)
+        ' The meta-data's key, types (the last column closing the list) and lengths; cust_name
+        ' serialized and returning its alternate on null, cust_since read-only and a nullable generic.
+        Assert.Contains(vbCrLf & "New DataColumn(""cust_since"", GetType(System.DateTime))}" & vbCrLf & "End Function", VB)
+        Assert.Contains(vbCrLf & "new DataColumn(""cust_since"", typeof(System.DateTime))};" & vbCrLf & "}", CS)
         Assert.Contains("_FieldLengths.Add(""cust_name"", 50)", VB)
         Assert.Contains("Me.BinaryFormatter.Serialize(loStream, value)", VB)
         Assert.Contains("Return ""(none)""", VB)

@@ -5,8 +5,8 @@ Namespace $Reporting_Namespace$
     ''' </summary>
     Public Class $safeitemname$
 
-$DataSource_Privates$
-$DataSource_Properties$
+        $DataSource_Privates$
+        $DataSource_Properties$
     End Class
 
 End Namespace

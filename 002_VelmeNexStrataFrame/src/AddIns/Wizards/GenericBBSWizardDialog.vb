@@ -24,7 +24,7 @@ Public Class GenericBBSWizardDialog
         SetObjectStates()
     End Sub
 
-    Private Sub txtNamespace_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub txtNamespace_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtNamespace.TextChanged
         SetObjectStates()
     End Sub
 

@@ -2197,10 +2197,10 @@ Namespace Business.Builders
             Next
 
             '-- remove the extra , and line break
-            lcReturn.Length -= 3
-            ' The cut above removes the trailing comma and the two-character line break that
-            ' AppendLine writes. The closing brace then follows the last column:
-            ' ...typeof(int)),\r\n becomes ...typeof(int)). At least one field is expected.
+            lcReturn.Length -= 1 + Environment.NewLine.Length
+            ' The cut above removes the trailing comma and the line break that AppendLine writes
+            ' (Environment.NewLine, one or two characters). The closing brace then follows the last
+            ' column: ...typeof(int)), and its line break become ...typeof(int)). At least one field is expected.
             lcReturn.AppendLine("};")
             lcReturn.AppendLine("}")
             lcReturn.Append(vbCrLf)

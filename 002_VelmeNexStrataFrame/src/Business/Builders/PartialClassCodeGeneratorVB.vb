@@ -1402,7 +1402,7 @@ Namespace Business.Builders
                 lcMethod.AppendLine(")), _")
             Next
 
-            lcMethod.Length -= 5
+            lcMethod.Length -= 3 + Environment.NewLine.Length
             lcMethod.AppendLine("}")
             lcMethod.AppendLine("End Function")
             lcMethod.Append(vbCrLf)
