@@ -1,23 +1,17 @@
 using System;
-using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
 using System.Reflection;
-using VelmeNex.StrataFrame.Data;
 
 namespace VelmeNex.StrataFrame.Package.Tests
 {
     internal static class TestSupport
     {
-        /// <summary>Makes "StrataFrame.db" in a new folder from the add-in's schema file, through the data layer.</summary>
+        /// <summary>Makes "StrataFrame.db" in a new folder through the host's store step.</summary>
         public static string CreateStoreFolder()
         {
             string folder = Path.Combine(Path.GetTempPath(), "sfstore-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(folder);
-            File.WriteAllBytes(Path.Combine(folder, "StrataFrame.db"), new byte[0]);
-            var store = new SqlDataSourceItem("schema", "Data Source=" + folder + ";Initial Catalog=StrataFrame");
-            foreach (string statement in File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StrataFrameStore.sql")).Split(';'))
-                if (statement.Contains("CREATE")) store.GetDataTable(new SqlCommand(statement));
+            Host.IdeHost.DeployStore(folder);
             return folder;
         }
     }

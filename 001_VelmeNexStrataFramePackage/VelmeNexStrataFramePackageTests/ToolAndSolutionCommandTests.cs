@@ -207,9 +207,10 @@ namespace VelmeNex.StrataFrame.Package.Tests
                 Assert.DoesNotContain("System.Windows.Forms.Button", names);
                 Assert.DoesNotContain("VelmeNex.StrataFrame.UI.Windows.Forms.StandardForm", names);
                 Assert.DoesNotContain("VelmeNex.StrataFrame.Messaging.MessageForm", names);
-                // The absent UI Expanded assembly ends the rebuild after its (empty) tab, through the code's own error window.
+                // The rebuild completes: the expanded tab always stands (its library holds no controls), the wrapper tabs only with their libraries.
+                Assert.Equal(new[] { "StrataFrame Controls & Components", "StrataFrame Expanded" }, toolbox.Tabs.Keys.OrderBy(k => k));
                 Assert.Empty(toolbox.Tabs["StrataFrame Expanded"]);
-                Assert.Contains(Host.Windows.Skip(shown), w => w.StartsWith("[window] Application Error") && w.Contains("CreateToolboxItemListExpanded"));
+                Assert.DoesNotContain(Host.Windows.Skip(shown), w => w.StartsWith("[window] Application Error"));
             });
         }
 

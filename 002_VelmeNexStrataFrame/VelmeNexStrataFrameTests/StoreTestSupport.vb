@@ -1,8 +1,7 @@
-Imports Mono.Data.Sqlite
 Imports VelmeNex.StrataFrame.Data
 
 ''' <summary>
-''' Makes a design-time store from the add-in's schema file in a new temporary folder and makes it
+''' Makes a design-time store in a new temporary folder, as the host deploys it, and makes it
 ''' the default data source. The tests that use the store share one collection, because the data
 ''' sources are shared.
 ''' </summary>
@@ -10,17 +9,10 @@ Public Module StoreTestSupport
 
     Public Const StoreCollection As String = "Design-time store"
 
-    ''' <summary>Creates the store "&lt;catalog&gt;.db" in a new folder; returns the folder.</summary>
-    Public Function CreateStoreFolder(Optional ByVal Catalog As String = "StrataFrame") As String
+    ''' <summary>Creates the store "StrataFrame.db" in a new folder through the host's store step; returns the folder.</summary>
+    Public Function CreateStoreFolder() As String
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "sfstore-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Folder)
-        Dim Schema As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StrataFrameStore.sql"))
-        Using Cn As New SqliteConnection("Data Source=" & Path.Combine(Folder, Catalog & ".db"))
-            Cn.Open()
-            Using Cmd As New SqliteCommand(Schema, Cn)
-                Cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        VelmeNex.StrataFrame.Host.IdeHost.DeployStore(Folder)
         Return Folder
     End Function
 

@@ -1,7 +1,8 @@
 // Part of the stand-in for the Visual Studio IDE: the host, which does the IDE's part and no more.
 // It builds the stand-in DTE over a solution folder, puts the framework assemblies in the common
-// folder, sites the package, connects the add-in, queries and runs their commands, logs (and, if
-// asked, closes) each window that opens, and saves changed documents at the end.
+// folder, deploys the design-time store, sites the package, connects the add-in, queries and runs
+// their commands, logs (and, if asked, closes) each window that opens, and saves changed documents
+// at the end.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel.Design;
@@ -13,6 +14,7 @@ using EnvDTE;
 using Extensibility;
 using Microsoft.VisualStudio.Shell;
 using VelmeNex.StrataFrame.AddIns;
+using VelmeNex.StrataFrame.Data;
 using VelmeNex.StrataFrame.Package;
 
 namespace VelmeNex.StrataFrame.Host
@@ -77,6 +79,23 @@ namespace VelmeNex.StrataFrame.Host
                 using (Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"SOFTWARE\VelmeNex\" + Tools[i, 0]))
                     key.SetValue("InstallPath", folder);
             }
+        }
+
+        /// <summary>
+        /// Deploys the design-time store, "StrataFrame.db", into a folder from the schema file beside
+        /// the host, as the framework's setup deploys its database before a connection is chosen. An
+        /// existing store is left alone.
+        /// </summary>
+        public static void DeployStore(string folder)
+        {
+            folder = Path.GetFullPath(folder);
+            string file = Path.Combine(folder, "StrataFrame.db");
+            if (File.Exists(file)) return;
+            Directory.CreateDirectory(folder);
+            File.WriteAllBytes(file, new byte[0]);
+            var store = new SqlDataSourceItem("store", "Data Source=" + folder + ";Initial Catalog=StrataFrame");
+            foreach (string statement in File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StrataFrameStore.sql")).Split(';'))
+                if (statement.Contains("CREATE")) store.GetDataTable(new System.Data.SqlClient.SqlCommand(statement));
         }
 
         /// <summary>Creates and sites the package (it autoloads with the IDE), which runs its Initialize.</summary>
