@@ -11,6 +11,7 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
     {
         public GradientFormHeader()
         {
+            ResizeRedraw = true;
         }
 
         /// <summary>Creates the header and adds it to the form's component container.</summary>
@@ -58,5 +59,23 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         /// <summary>Whether the header draws with the theme's alternate colours.</summary>
         [DefaultValue(false)]
         public bool UseAlternateThemeColors { get; set; }
+
+        /// <summary>Plainest form of the banner: the image at the left, the bold title, the detail text under it.</summary>
+        protected override void OnPaint(SWF.PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            int x = 8;
+            if (_headerImage != null)
+            {
+                e.Graphics.DrawImage(_headerImage, x, (Height - _headerImage.Height) / 2, _headerImage.Width, _headerImage.Height);
+                x += _headerImage.Width + 8;
+            }
+            using (var bold = new Font(Font, FontStyle.Bold))
+            {
+                SWF.TextRenderer.DrawText(e.Graphics, _title, bold, new Point(x, 8), ForeColor);
+                var detail = new Rectangle(x + 8, 12 + bold.Height, Width - x - 16, Height - 12 - bold.Height);
+                SWF.TextRenderer.DrawText(e.Graphics, _detailText, Font, detail, ForeColor, SWF.TextFormatFlags.WordBreak);
+            }
+        }
     }
 }

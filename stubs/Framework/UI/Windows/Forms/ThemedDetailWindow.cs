@@ -5,6 +5,7 @@
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Drawing;
 using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
@@ -32,6 +33,19 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         /// <summary>The form the window sits on.</summary>
         [DefaultValue(null)]
         public SWF.ContainerControl ParentContainer { get; set; }
+
+        /// <summary>Plainest form of the window: one "Description  Value" line per item.</summary>
+        protected override void OnPaint(SWF.PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            int y = 2;
+            foreach (var item in _items)
+            {
+                SWF.TextRenderer.DrawText(e.Graphics, item.Description, Font, new Point(2, y), ForeColor);
+                SWF.TextRenderer.DrawText(e.Graphics, System.Convert.ToString(item.Value), Font, new Point(DescriptionColumnWidth, y), ForeColor);
+                y += Font.Height + 2;
+            }
+        }
     }
 
     /// <summary>The items of a ThemedDetailWindow, addressed by position or by Name.</summary>
@@ -66,6 +80,7 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         /// <summary>Appends the given items.</summary>
         public void AddRange(DetailWindowItem[] items)
         {
+            foreach (var item in items) item.Owner = _owner;
             _list.AddRange(items);
             _owner.Invalidate();
         }
@@ -87,10 +102,24 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         /// <summary>The key the item is found by.</summary>
         public string Name { get; set; } = "";
 
+        private string _description = "";
+        private object _value;
+
+        /// <summary>The window the item is shown in, once added; repainted when the item changes.</summary>
+        internal ThemedDetailWindow Owner { get; set; }
+
         /// <summary>The text in the description column.</summary>
-        public string Description { get; set; } = "";
+        public string Description
+        {
+            get { return _description; }
+            set { _description = value ?? ""; Owner?.Invalidate(); }
+        }
 
         /// <summary>The value shown in the value column.</summary>
-        public object Value { get; set; }
+        public object Value
+        {
+            get { return _value; }
+            set { _value = value; Owner?.Invalidate(); }
+        }
     }
 }

@@ -2,6 +2,7 @@
 // Stands in for VelmeNex.StrataFrame.UI.Windows.Forms.ThemedGroupBox, a group panel that paints
 // its own title bar (style per TitleStyle) in the application theme's colours.
 using System.ComponentModel;
+using System.Drawing;
 using SWF = System.Windows.Forms;
 
 namespace VelmeNex.StrataFrame.UI.Windows.Forms
@@ -41,5 +42,24 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         /// <summary>The form the group sits on.</summary>
         [DefaultValue(null)]
         public SWF.ContainerControl ParentContainer { get; set; }
+
+        /// <summary>The body under the title bar, where docked children go (the whole group when the title is hidden).</summary>
+        public override Rectangle DisplayRectangle
+        {
+            get
+            {
+                if (TitleStyle == ThemedGroupBoxTitleType.Hidden) return base.DisplayRectangle;
+                int top = Font.Height + 3;
+                return new Rectangle(2, top, System.Math.Max(0, Width - 4), System.Math.Max(0, Height - top - 2));
+            }
+        }
+
+        /// <summary>Plainest form of the title bar: the title text at the top.</summary>
+        protected override void OnPaint(SWF.PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (TitleStyle != ThemedGroupBoxTitleType.Hidden)
+                SWF.TextRenderer.DrawText(e.Graphics, _title, Font, new Point(2, 1), ForeColor);
+        }
     }
 }
