@@ -174,13 +174,20 @@ namespace VelmeNex.StrataFrame.Package.Tests
                     };
                     Assert.Equal(SWF.DialogResult.OK, dialog.ShowDialog());
                 }
+                // Re-opened and OK'd without a change, the dialog shows and keeps the stored row.
                 using (var dialog = new PreferencesDialog(ExtensibilityBasics.GetCurrentDTE()))
+                {
+                    dialog.Shown += delegate { ((SWF.Button)dialog.Controls["cmdOK"]).PerformClick(); };
+                    Assert.Equal(SWF.DialogResult.OK, dialog.ShowDialog());
+                    Assert.Equal((int)ApplicationThemeName.Custom, ((SWF.ComboBox)dialog.Controls["cboTheme"]).SelectedValue);
                     Assert.Equal("Shop.Themes.Blue, Shop", dialog.Controls["txtCustomTheme"].Text);
+                }
             });
             DataTable rows = DataLayer.DataSources[""].GetDataTable(new SqlCommand("SELECT * FROM DTEPreferences"));
             Assert.Equal(1, rows.Rows.Count);
             Assert.Equal("Sample", rows.Rows[0]["pref_SolutionName"]);
             Assert.Equal((long)ApplicationThemeName.Custom, Convert.ToInt64(rows.Rows[0]["pref_ApplicationTheme"]));
+            Assert.Equal("Shop.Themes.Blue, Shop", rows.Rows[0]["pref_CustomThemeFullName"]);
             Assert.Equal("IBM.Data.DB2", rows.Rows[0]["pref_Db2ProviderName"]);
             Assert.True(Convert.ToBoolean(rows.Rows[0]["pref_ShowFieldsInAlphaOrder"]));
             Assert.False(Convert.ToBoolean(rows.Rows[0]["pref_ShowFullBOName"]));

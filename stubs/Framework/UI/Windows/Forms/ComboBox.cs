@@ -1,7 +1,8 @@
 // Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
 // Stands in for VelmeNex.StrataFrame.UI.Windows.Forms.ComboBox, a combo box whose SelectedValue
 // is bound to a field (BindingField) of a business object's current row, and which raises
-// ParentFormLoading when its host form loads so the list can be filled before binding.
+// ParentFormLoading when its host form loads so the list can be filled before binding (on a
+// StandardForm before its business objects load). Filling the list writes nothing into the field.
 using System;
 using System.ComponentModel;
 using VelmeNex.StrataFrame.Business;
@@ -26,16 +27,18 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
 
         private SWF.ContainerControl _parentContainer;
 
-        /// <summary>The form the combo box sits on; its loading raises ParentFormLoading.</summary>
+        /// <summary>The form the combo box sits on; its loading raises ParentFormLoading (a StandardForm's before its rows are shown).</summary>
         [DefaultValue(null)]
         public SWF.ContainerControl ParentContainer
         {
             get { return _parentContainer; }
             set
             {
-                if (_parentContainer is SWF.Form oldForm) oldForm.Load -= ParentForm_Load;
+                if (_parentContainer is StandardForm oldStandard) oldStandard.ListsLoading -= ParentForm_Load;
+                else if (_parentContainer is SWF.Form oldForm) oldForm.Load -= ParentForm_Load;
                 _parentContainer = value;
-                if (_parentContainer is SWF.Form newForm) newForm.Load += ParentForm_Load;
+                if (_parentContainer is StandardForm newStandard) newStandard.ListsLoading += ParentForm_Load;
+                else if (_parentContainer is SWF.Form newForm) newForm.Load += ParentForm_Load;
             }
         }
 
@@ -74,6 +77,13 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
         protected override void OnDataSourceChanged(EventArgs e)
         {
             Binding.Quietly(() => base.OnDataSourceChanged(e));
+            Binding.Show();
+        }
+
+        /// <summary>Nor does the list a data source fills once the form gives it a binding context.</summary>
+        protected override void OnBindingContextChanged(EventArgs e)
+        {
+            Binding.Quietly(() => base.OnBindingContextChanged(e));
             Binding.Show();
         }
 

@@ -65,11 +65,13 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
             Quietly(() => _show(_bo.CurrentRow == null ? null : p.GetValue(_bo)));
         }
 
-        /// <summary>Writes the control's value into the field of the current row.</summary>
+        /// <summary>Writes the control's value into the field of the current row (not while its StandardForm loads).</summary>
         internal void ControlChanged()
         {
             PropertyDescriptor p = Property;
             if (_busy || p == null || _bo.CurrentRow == null) return;
+            var form = Control.FindForm() as StandardForm;
+            if (form != null && form.Loading) return;
             Quietly(() => p.SetValue(_bo, ToType(_read(), p.PropertyType)));
         }
 

@@ -1,7 +1,8 @@
 // Part of the stand-in replacement for the StrataFrame framework, which can't be had here.
 // Stands in for VelmeNex.StrataFrame.UI.Windows.Forms.StandardForm, the form base that owns the
 // business objects placed on it: it saves or undoes them, shows their broken rules through an
-// ErrorProvider and remembers its size and position under a registry key.
+// ErrorProvider and remembers its size and position under a registry key. While it loads, its
+// combo boxes fill their lists before the rows are shown, and its bound controls write nothing.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -69,11 +70,35 @@ namespace VelmeNex.StrataFrame.UI.Windows.Forms
             return SaveUndoResult.Success;
         }
 
-        /// <summary>The business objects raise ParentFormLoading before the form's Load handlers run.</summary>
+        /// <summary>Raised first when the form loads, so the combo boxes fill their lists before the rows are shown.</summary>
+        internal event EventHandler ListsLoading;
+
+        /// <summary>Whether the form is being created and loaded; its bound controls then write nothing into the business objects.</summary>
+        internal bool Loading { get; private set; }
+
+        /// <summary>Creating the form fills the lists bound to data sources, then loads it; both count as loading.</summary>
+        protected override void OnCreateControl()
+        {
+            WhileLoading(() => base.OnCreateControl());
+        }
+
+        /// <summary>The combo boxes fill their lists, then the business objects raise ParentFormLoading, then the form's Load handlers run.</summary>
         protected override void OnLoad(EventArgs e)
         {
-            foreach (BusinessLayer bo in BusinessObjects) bo.RaiseParentFormLoading();
-            base.OnLoad(e);
+            WhileLoading(() =>
+            {
+                ListsLoading?.Invoke(this, e);
+                foreach (BusinessLayer bo in BusinessObjects) bo.RaiseParentFormLoading();
+                base.OnLoad(e);
+            });
+        }
+
+        private void WhileLoading(Action action)
+        {
+            bool was = Loading;
+            Loading = true;
+            try { action(); }
+            finally { Loading = was; }
         }
 
         /// <summary>The business objects placed on this form (held in its fields, with the form as ParentContainer).</summary>
