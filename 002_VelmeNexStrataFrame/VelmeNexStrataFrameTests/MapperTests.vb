@@ -187,6 +187,12 @@ Public Class MapperTests
         Assert.Equal("cust_name|System.Text.StringBuilder|1|Customers.Edit", T.Sql("SELECT piex_fieldname || '|' || piex_datatype || '|' || piex_readonly || '|' || piex_securitykey FROM DTEproject_item_exceptions WHERE piex_pitem_pk = " & Item))
         Assert.Contains("cust_name|System.Text.StringBuilder|no|no|no|Do Not Allow Nulls|None|yes|Customers.Edit", T.FieldRows())
 
+        ' Re-opened and OK'd without a change, a stored alternate for NULL stays as it is.
+        T.Sql("UPDATE DTEproject_item_exceptions SET piex_allownulls = 2, piex_nullvalue = '""(none)""'")
+        T.SelectField("cust_name")
+        T.Run(Sub() T.Mapper.cmdCustomize.PerformClick(), Sub(W) MapperTry.Press(W, "cmdOK"))
+        Assert.Equal("2|""(none)""", T.Sql("SELECT piex_allownulls || '|' || piex_nullvalue FROM DTEproject_item_exceptions"))
+
         T.SelectField("cust_name")
         T.Run(Sub() T.Mapper.cmdClearCustomize.PerformClick())
         Assert.Equal(0L, T.Sql("SELECT COUNT(*) FROM DTEproject_item_exceptions"))
