@@ -2,8 +2,8 @@
 //   IdeHost.exe <solution folder> [--close-windows <seconds>] <step>...
 // Steps, run in order: store <folder> (deploy the design-time store StrataFrame.db there, as the
 // framework's setup deploys its database), tools <folder> (install the launched programs' stand-in
-// there and set their InstallPath values), package (site the package), addin (connect the add-in), list (the
-// package's commands with their query state, and the add-in's commands and menu buttons),
+// there and set their InstallPath values), package (site the package), addin (connect the add-in),
+// list (the package's commands with their query state, and the add-in's commands and menu buttons),
 // invoke <id> (a package command, e.g. 0x109), query <name> and exec <name> (an add-in command,
 // e.g. VersionForm), template <template folder> <project> <item name> (Add New Item with an item
 // template, e.g. 002_VelmeNexStrataFrame/Templates/GenericBBS), open <file> [<from> <to>] (make a
