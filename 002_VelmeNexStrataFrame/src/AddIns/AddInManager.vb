@@ -467,6 +467,10 @@ Namespace AddIns
         ''' </remarks>
         ''' <seealso class='IDTExtensibility2' />
         Public Sub OnDisconnection(ByVal disconnectMode As ext_DisconnectMode, ByRef custom As Array) Implements IDTExtensibility2.OnDisconnection
+            If _SolutionEvents IsNot Nothing Then
+                RemoveHandler _SolutionEvents.Opened, AddressOf Handler_SolutionOpened
+                _SolutionEvents = Nothing
+            End If
         End Sub
 
         ''' <summary>
@@ -706,6 +710,7 @@ Namespace AddIns
                         ' copyright addin dialog
                         Dim dlg As New CopyrightAddInDialog
                         dlg.ShowDialog()
+                        dlg.Dispose()
 
                     ElseIf commandName.Equals(TBI_COMMAND_NAME) Then
 
@@ -727,6 +732,7 @@ Namespace AddIns
                         Else
                             Dim frm As New PreferencesDialog(_DTE)
                             frm.ShowDialog()
+                            frm.Dispose()
                         End If
                     ElseIf commandName.Equals(DBC_COMMAND_NAME) Then
 
