@@ -385,7 +385,7 @@ Public Class DTEproject_computer_tieBO
         cmd.Parameters("@ComputerName").Value = My.Computer.Name
 
         Dim obj As Object = ExecuteScalar(cmd)
-        If (obj Is System.DBNull.Value) Then Return -1
+        If (obj Is Nothing) OrElse (obj Is System.DBNull.Value) Then Return -1
 
         Return CInt(obj)
     End Function
