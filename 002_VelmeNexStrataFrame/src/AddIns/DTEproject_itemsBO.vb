@@ -1557,8 +1557,7 @@ Public Class DTEproject_itemsBO
     Else
 
       ' pitem_structuretype holds the integer value of BusinessObjectMapperStructureType. Each
-      ' structure type reads a different connection-string column of the project row, and
-      ' DatabaseDeploymentToolkit maps to the DB2 column.
+      ' structure type reads a different connection-string column of the project row.
       Select Case pitem_structuretype
         Case BusinessObjectMapperStructureType.OleDb
           Return GetOleDbConnectionString(pitem_proj_pk)
@@ -1566,7 +1565,7 @@ Public Class DTEproject_itemsBO
           Return GetOracleConnectionString(pitem_proj_pk)
         Case BusinessObjectMapperStructureType.SqlServer
           Return GetSqlConnectionString(pitem_proj_pk)
-        Case BusinessObjectMapperStructureType.DatabaseDeploymentToolkit
+        Case BusinessObjectMapperStructureType.Db2
           Return GetDb2ConnectionString(pitem_proj_pk)
       End Select
     End If
@@ -1604,8 +1603,7 @@ Public Class DTEproject_itemsBO
   Public Function GetDb2ConnectionString(ByVal ProjectPK As Integer) As String
     Dim cmd As New SqlClient.SqlCommand
     With cmd
-      ' Same lookup as GetSqlConnectionString against the DB2 column; GetConnectionString uses it
-      ' for DatabaseDeploymentToolkit items.
+      ' Same lookup as GetSqlConnectionString against the DB2 column.
       .CommandText = "SELECT proj_db2connstring FROM DTEprojects WHERE proj_pk = @proj_pk"
       .Parameters.Add("@proj_pk", SqlDbType.Int)
       .Parameters("@proj_pk").Value = ProjectPK
