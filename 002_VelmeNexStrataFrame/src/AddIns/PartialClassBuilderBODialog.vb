@@ -92,6 +92,7 @@ Public Class PartialClassBuilderBODialog
                     ProjectItems.pitem_mdtablepk = metaPartial.SelectedTablePK
                     SetDetailWindow(BusinessObjectMapperStructureType.DatabaseDeploymentToolkit, True)
                 End If
+                metaPartial.Dispose()
             Case BusinessObjectMapperStructureType.OLEDB
                 oleDbPartial = New PartialClassBuilderOleDbDialog(ProjectItems.GetConnectionString)
                 ' If the user cancels the source dialog, no field is changed and the detail window
@@ -106,6 +107,7 @@ Public Class PartialClassBuilderBODialog
                     ' be assigned before this call.
                     SetDetailWindow(BusinessObjectMapperStructureType.OLEDB, True)
                 End If
+                oleDbPartial.Dispose()
 
             Case BusinessObjectMapperStructureType.Oracle
                 oraclePartial = New PartialClassBuilderOracleDialog(ProjectItems.GetConnectionString)
@@ -119,6 +121,7 @@ Public Class PartialClassBuilderBODialog
 
                     SetDetailWindow(BusinessObjectMapperStructureType.Oracle, True)
                 End If
+                oraclePartial.Dispose()
             Case BusinessObjectMapperStructureType.SqlServer ' SQL Server
                 sqlPartial = New PartialClassBuilderSqlDialog(ProjectItems.GetConnectionString)
                 If sqlPartial.ShowDialog = DialogResult.OK Then
@@ -129,6 +132,7 @@ Public Class PartialClassBuilderBODialog
 
                     SetDetailWindow(BusinessObjectMapperStructureType.SqlServer, True)
                 End If
+                sqlPartial.Dispose()
             Case BusinessObjectMapperStructureType.Db2
                 db2Partial = New PartialClassBuilderDb2Dialog(ProjectItems.GetConnectionString)
                 If db2Partial.ShowDialog = DialogResult.OK Then
@@ -139,6 +143,7 @@ Public Class PartialClassBuilderBODialog
 
                     SetDetailWindow(BusinessObjectMapperStructureType.Db2, True)
                 End If
+                db2Partial.Dispose()
         End Select
     End Sub
 
@@ -305,10 +310,16 @@ Public Class PartialClassBuilderBODialog
 
         ' The caller owns the returned key and must close it. The key is opened writable because
         ' SaveFormStateToRegistry writes to it.
-        RegKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\Mapper", True)
-        If RegKey Is Nothing Then
-            RegKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
-        End If
+        Try
+            RegKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\Mapper", True)
+            If RegKey Is Nothing Then
+                RegKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
+            End If
+        Catch ex As System.Security.SecurityException
+            RegKey = My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
+        Catch ex As UnauthorizedAccessException
+            RegKey = My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
+        End Try
         Return RegKey
     End Function
 
