@@ -715,6 +715,7 @@ Public Class PartialClassBuilderCustomizeWizard
     ''' its tick.
     ''' </summary>
     Private Sub tvItems_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvItems.NodeMouseClick
+        If Me.tvItems.HitTest(e.Location).Location <> TreeViewHitTestLocations.PlusMinus Then _ChangingNode = Nothing
         If e.Node Is Me.tvItems.SelectedNode Then
             ChangeNodeState(e.Node)
         Else
