@@ -71,29 +71,32 @@ Public Class PartialClassBuilderDb2Dialog
             Exit Sub
         End Try
 
-        Dim Databases As System.Data.DataTable
-        Databases = Me._Connection.GetSchema("Tables")
+        Try
+            Dim Databases As System.Data.DataTable
+            Databases = Me._Connection.GetSchema("Tables")
 
-        'pull all Databaserows 
-        Dim DatabaseRow As System.Data.DataRow
-        For Each DatabaseRow In Databases.Rows
-            'build a List of Database objects to sort and add to the tree
-            If Not DatabaseStrings.Contains(CType(DatabaseRow.Item("TABLE_CATALOG"), String)) Then
-                DatabaseStrings.Add(CType(DatabaseRow.Item("TABLE_CATALOG"), String))
-            End If
-        Next
+            'pull all Databaserows 
+            Dim DatabaseRow As System.Data.DataRow
+            For Each DatabaseRow In Databases.Rows
+                'build a List of Database objects to sort and add to the tree
+                If Not DatabaseStrings.Contains(CType(DatabaseRow.Item("TABLE_CATALOG"), String)) Then
+                    DatabaseStrings.Add(CType(DatabaseRow.Item("TABLE_CATALOG"), String))
+                End If
+            Next
 
-        'enumerate databases
-        DatabaseStrings.Sort()
-        Dim DatabaseString As String
-        For Each DatabaseString In DatabaseStrings
-            NewServerNode.Nodes.Add(BuildDatabaseNode(DatabaseString))
-        Next
+            'enumerate databases
+            DatabaseStrings.Sort()
+            Dim DatabaseString As String
+            For Each DatabaseString In DatabaseStrings
+                NewServerNode.Nodes.Add(BuildDatabaseNode(DatabaseString))
+            Next
 
-        Me.tvTables.TreeViewNodeSorter = New VelmeNex.StrataFrame.UI.Windows.Forms.TreeNodeComparer(True)
-        Me.tvTables.Sort()
-        Me.tvTables.Nodes.Add(NewServerNode)
-        Me._Connection.Close()
+            Me.tvTables.TreeViewNodeSorter = New VelmeNex.StrataFrame.UI.Windows.Forms.TreeNodeComparer(True)
+            Me.tvTables.Sort()
+            Me.tvTables.Nodes.Add(NewServerNode)
+        Finally
+            Me._Connection.Close()
+        End Try
 
         Return
     End Sub
