@@ -399,7 +399,7 @@ Namespace AddIns
                     If _ExpandedNodes.Contains(NI.Project) Then
                         NP.Expand()
                     End If
-                    If _SelectedNodeTag.NodeType = NodeType.Project AndAlso _SelectedNodeTag.Project Is Prj Then
+                    If _SelectedNodeTag.NodeType = NodeType.Project AndAlso _SelectedNodeTag.Project Is Prj.Object Then
                         _NodeToSelect = NP
                     End If
                     Avail = _Proj.Count > 0
