@@ -56,6 +56,7 @@ Partial Public Class PartialClassBuilderDialog
             If x.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Me.BuildTreeView()
             End If
+            x.Dispose()
 
         Catch ex As System.Exception
             Me.ShowErrorDialog(ex)
@@ -283,7 +284,7 @@ Partial Public Class PartialClassBuilderDialog
                 Try
                     wsp = recordFile.Open("{00000000-0000-0000-0000-000000000000}")
                 Catch ex As System.Exception
-
+                    Throw
                 End Try
 
                 ' SelectAll moves the editor selection. If the document was already open, the
@@ -482,9 +483,11 @@ Partial Public Class PartialClassBuilderDialog
             Me.SetItemDescription(selectedNodeInfo)
 
         Catch ex As System.Collections.Generic.KeyNotFoundException
+            Me.cmdDeleteConfiguration.Enabled = False
             Me.lnkProjectProperties.Enabled = False
             Me.lnkProject.Enabled = False
             Me.lnkBO.Enabled = False
+            Me.SetItemDescription(DirectCast(SelectedNode.Tag, NodeInfo))
 
         Catch ex As System.Exception
             Me.ShowErrorDialog(ex)
