@@ -299,7 +299,8 @@ Partial Public Class PartialClassBuilderDialog
                 Try
                     EditItemWindow = CodeFileProjectItem.Open(EnvDTE.Constants.vsViewKindPrimary)
                 Catch ex As Exception
-                    'cannot open file for some reason, skip it
+                    'cannot open file for some reason, report it
+                    Throw
                 End Try
 
                 Dim NewDoc As TextDocument = CType(CodeFileProjectItem.Document.Object("TextDocument"), TextDocument)
@@ -524,80 +525,83 @@ Partial Public Class PartialClassBuilderDialog
         'open connection
         Dim DbConn As New OleDb.OleDbConnection(ConnectionString)
         DbConn.Open()
+        Try
 
-        'pull type xref table from metadata
-        XRefTable = DbConn.GetSchema("DataTypes")
+            'pull type xref table from metadata
+            XRefTable = DbConn.GetSchema("DataTypes")
 
-        'get columns table
-        SchemaTable = DbConn.GetSchema("Columns", New String() {Nothing, Nothing, TableName, Nothing})
+            'get columns table
+            SchemaTable = DbConn.GetSchema("Columns", New String() {Nothing, Nothing, TableName, Nothing})
 
-        'sort by field/column number
-        SchemaTable.DefaultView.Sort = "ORDINAL_POSITION"
+            'sort by field/column number
+            SchemaTable.DefaultView.Sort = "ORDINAL_POSITION"
 
-        For i = 0 To SchemaTable.DefaultView.Count - 1
+            For i = 0 To SchemaTable.DefaultView.Count - 1
 
-            ColumnRow = SchemaTable.DefaultView.Item(i).Row 'get column schema from meta table
+                ColumnRow = SchemaTable.DefaultView.Item(i).Row 'get column schema from meta table
 
-            'setup field row
-            FieldRow = FieldTable.NewRow
-            FieldRow("fld_name") = ColumnRow("COLUMN_NAME")
-            FieldRow("fld_desc") = ColumnRow("COLUMN_NAME")
-            FieldRow("fld_comment") = ""
+                'setup field row
+                FieldRow = FieldTable.NewRow
+                FieldRow("fld_name") = ColumnRow("COLUMN_NAME")
+                FieldRow("fld_desc") = ColumnRow("COLUMN_NAME")
+                FieldRow("fld_comment") = ""
 
-            'setup type
-            Dim SqlType As Int32 = CInt(ColumnRow("DATA_TYPE"))
-            Try
-                ' Types are matched by native type code, and the first matching DataTypes row
-                ' wins. When nothing matches, the index throws and the catch falls back to
-                ' System.Object.
-                XRefRow = XRefTable.Select("NativeDataType='" & SqlType.ToString & "'")(0)
-                FieldRow("fld_dotnettype") = XRefRow("DataType")
-                ' The parameter object is used only to convert the provider type into a DbType.
-                OleType.OleDbType = CType(XRefRow("ProviderDbType"), OleDb.OleDbType)
-                FieldRow("fld_type") = OleType.DbType
-                FieldRow("fld_nativedbtype") = XRefRow("ProviderDbType")
-            Catch ex As Exception
-                'in case we encounter a data type we cant match up
-                FieldRow("fld_dotnettype") = "System.Object"
-                FieldRow("fld_type") = DbType.Object
-                FieldRow("fld_nativedbtype") = 1
-            End Try
+                'setup type
+                Dim SqlType As Int32 = CInt(ColumnRow("DATA_TYPE"))
+                Try
+                    ' Types are matched by native type code, and the first matching DataTypes row
+                    ' wins. When nothing matches, the index throws and the catch falls back to
+                    ' System.Object.
+                    XRefRow = XRefTable.Select("NativeDataType='" & SqlType.ToString & "'")(0)
+                    FieldRow("fld_dotnettype") = XRefRow("DataType")
+                    ' The parameter object is used only to convert the provider type into a DbType.
+                    OleType.OleDbType = CType(XRefRow("ProviderDbType"), OleDb.OleDbType)
+                    FieldRow("fld_type") = OleType.DbType
+                    FieldRow("fld_nativedbtype") = XRefRow("ProviderDbType")
+                Catch ex As Exception
+                    'in case we encounter a data type we cant match up
+                    FieldRow("fld_dotnettype") = "System.Object"
+                    FieldRow("fld_type") = DbType.Object
+                    FieldRow("fld_nativedbtype") = 1
+                End Try
 
-            ' Size is recorded only for string and binary types. All other fields leave fld_size
-            ' unset.
-            Select Case CType(FieldRow("fld_type"), DbType)
-                Case DbType.AnsiString, DbType.Binary, DbType.String, DbType.AnsiStringFixedLength, DbType.StringFixedLength
-                    FieldRow("fld_size") = ColumnRow("CHARACTER_MAXIMUM_LENGTH")
-            End Select
+                ' Size is recorded only for string and binary types. All other fields leave fld_size
+                ' unset.
+                Select Case CType(FieldRow("fld_type"), DbType)
+                    Case DbType.AnsiString, DbType.Binary, DbType.String, DbType.AnsiStringFixedLength, DbType.StringFixedLength
+                        FieldRow("fld_size") = ColumnRow("CHARACTER_MAXIMUM_LENGTH")
+                End Select
 
-            FieldRow("fld_rank") = ColumnRow("ORDINAL_POSITION")
-            FieldRow("fld_primarykey") = False
+                FieldRow("fld_rank") = ColumnRow("ORDINAL_POSITION")
+                FieldRow("fld_primarykey") = False
 
-            FieldTable.Rows.Add(FieldRow)
-        Next
+                FieldTable.Rows.Add(FieldRow)
+            Next
 
-        'locate primary key
-        SchemaTable = DbConn.GetSchema("Indexes", New String() {Nothing, Nothing, Nothing, Nothing, TableName})
+            'locate primary key
+            SchemaTable = DbConn.GetSchema("Indexes", New String() {Nothing, Nothing, Nothing, Nothing, TableName})
 
-        'locate primary key
-        If SchemaTable.Rows.Count > 0 Then
-            Try
-                PrimaryKey = CStr(SchemaTable.Select("PRIMARY_KEY=1")(0)("COLUMN_NAME"))
+            'locate primary key
+            If SchemaTable.Rows.Count > 0 Then
+                Try
+                    PrimaryKey = CStr(SchemaTable.Select("PRIMARY_KEY=1")(0)("COLUMN_NAME"))
 
-                Dim Cols() As DataRow = FieldTable.Select("fld_name='" & PrimaryKey & "'")
-                If Cols.Length > 0 Then
-                    'mark field as primary key
-                    CType(Cols.GetValue(0), DataRow)("fld_primarykey") = True
-                End If
-                Cols = Nothing
+                    Dim Cols() As DataRow = FieldTable.Select("fld_name='" & PrimaryKey & "'")
+                    If Cols.Length > 0 Then
+                        'mark field as primary key
+                        CType(Cols.GetValue(0), DataRow)("fld_primarykey") = True
+                    End If
+                    Cols = Nothing
 
-            Catch ex As Exception
-                'unable to get primary key for this table, so give up
-            End Try
-        End If
+                Catch ex As Exception
+                    'unable to get primary key for this table, so give up
+                End Try
+            End If
 
-        'clean up
-        DbConn.Close()
+        Finally
+            'clean up
+            DbConn.Close()
+        End Try
         FieldTable.TableName = "Fields"
 
         Return FieldTable
@@ -624,78 +628,81 @@ Partial Public Class PartialClassBuilderDialog
         'open connection
         Dim DbConn As New OracleClient.OracleConnection(ConnectionString)
         DbConn.Open()
+        Try
 
-        'pull type xref table from metadata
-        XRefTable = DbConn.GetSchema("DataTypes")
+            'pull type xref table from metadata
+            XRefTable = DbConn.GetSchema("DataTypes")
 
-        'get columns table
-        SchemaTable = DbConn.GetSchema("Columns", New String() {TableSchemaName, TableName, Nothing})
+            'get columns table
+            SchemaTable = DbConn.GetSchema("Columns", New String() {TableSchemaName, TableName, Nothing})
 
-        'sort by field/column number
-        SchemaTable.DefaultView.Sort = "ID"
+            'sort by field/column number
+            SchemaTable.DefaultView.Sort = "ID"
 
-        For i = 0 To SchemaTable.DefaultView.Count - 1
+            For i = 0 To SchemaTable.DefaultView.Count - 1
 
-            ColumnRow = SchemaTable.DefaultView.Item(i).Row 'get column schema from meta table
+                ColumnRow = SchemaTable.DefaultView.Item(i).Row 'get column schema from meta table
 
-            'setup field row
-            FieldRow = FieldTable.NewRow
-            FieldRow("fld_name") = ColumnRow("COLUMN_NAME")
-            FieldRow("fld_desc") = ColumnRow("COLUMN_NAME")
-            FieldRow("fld_comment") = ""
+                'setup field row
+                FieldRow = FieldTable.NewRow
+                FieldRow("fld_name") = ColumnRow("COLUMN_NAME")
+                FieldRow("fld_desc") = ColumnRow("COLUMN_NAME")
+                FieldRow("fld_comment") = ""
 
-            Dim DataType As String = CStr(ColumnRow("DATATYPE")) 'get type name from source table
-            ' Strips a single numeric length so the name can be looked up in DataTypes.
-            ' "VARCHAR2(50)" becomes "VARCHAR2", while "NUMBER(10,2)" is left as it is because of
-            ' the comma.
-            DataType = System.Text.RegularExpressions.Regex.Replace(DataType, "\([0-9]+\)", "") 'remove length from type
+                Dim DataType As String = CStr(ColumnRow("DATATYPE")) 'get type name from source table
+                ' Strips a single numeric length so the name can be looked up in DataTypes.
+                ' "VARCHAR2(50)" becomes "VARCHAR2", while "NUMBER(10,2)" is left as it is because of
+                ' the comma.
+                DataType = System.Text.RegularExpressions.Regex.Replace(DataType, "\([0-9]+\)", "") 'remove length from type
 
-            'setup type
-            Try
-                ' Only the first row with a matching type name is used. With no match, indexing
-                ' the empty result throws, and the catch falls back to System.Object.
-                XRefRow = XRefTable.Select("TypeName='" & DataType & "'")(0)
-                FieldRow("fld_dotnettype") = XRefRow("DataType")
-                OracType.OracleType = CType(XRefRow("ProviderDbType"), OracleClient.OracleType)
-                FieldRow("fld_type") = OracType.DbType
-                FieldRow("fld_nativedbtype") = XRefRow("ProviderDbType")
-            Catch ex As Exception
-                'In case we encounter a data type we cant match up
-                FieldRow("fld_dotnettype") = "System.Object"
-                FieldRow("fld_type") = DbType.Object
-                FieldRow("fld_nativedbtype") = 1
-            End Try
+                'setup type
+                Try
+                    ' Only the first row with a matching type name is used. With no match, indexing
+                    ' the empty result throws, and the catch falls back to System.Object.
+                    XRefRow = XRefTable.Select("TypeName='" & DataType & "'")(0)
+                    FieldRow("fld_dotnettype") = XRefRow("DataType")
+                    OracType.OracleType = CType(XRefRow("ProviderDbType"), OracleClient.OracleType)
+                    FieldRow("fld_type") = OracType.DbType
+                    FieldRow("fld_nativedbtype") = XRefRow("ProviderDbType")
+                Catch ex As Exception
+                    'In case we encounter a data type we cant match up
+                    FieldRow("fld_dotnettype") = "System.Object"
+                    FieldRow("fld_type") = DbType.Object
+                    FieldRow("fld_nativedbtype") = 1
+                End Try
 
-            ' Size is taken only for character types. Every other field leaves fld_size unset.
-            Select Case CType(FieldRow("fld_nativedbtype"), OracleClient.OracleType)
-                Case OracleClient.OracleType.VarChar, OracleClient.OracleType.NVarChar, OracleClient.OracleType.Char, OracleClient.OracleType.NChar
-                    FieldRow("fld_size") = ColumnRow("LENGTH")
-            End Select
+                ' Size is taken only for character types. Every other field leaves fld_size unset.
+                Select Case CType(FieldRow("fld_nativedbtype"), OracleClient.OracleType)
+                    Case OracleClient.OracleType.VarChar, OracleClient.OracleType.NVarChar, OracleClient.OracleType.Char, OracleClient.OracleType.NChar
+                        FieldRow("fld_size") = ColumnRow("LENGTH")
+                End Select
 
-            FieldRow("fld_rank") = ColumnRow("ID")
-            FieldRow("fld_primarykey") = False
+                FieldRow("fld_rank") = ColumnRow("ID")
+                FieldRow("fld_primarykey") = False
 
-            FieldTable.Rows.Add(FieldRow)
-        Next
+                FieldTable.Rows.Add(FieldRow)
+            Next
 
-        'Locate primary key
-        SchemaTable = DbConn.GetSchema("PrimaryKeys", New String() {TableSchemaName, TableName, Nothing})
-        If SchemaTable.Rows.Count > 0 Then
-            PrimaryKeyIndex = CStr(SchemaTable.Rows(0)("INDEX_NAME"))
-            ' The index columns are looked up by index name alone.
-            SchemaTable = DbConn.GetSchema("IndexColumns", New String() {Nothing, PrimaryKeyIndex, Nothing, Nothing, Nothing})
+            'Locate primary key
+            SchemaTable = DbConn.GetSchema("PrimaryKeys", New String() {TableSchemaName, TableName, Nothing})
             If SchemaTable.Rows.Count > 0 Then
-                PrimaryKey = CStr(SchemaTable.Rows(0)("COLUMN_NAME"))
+                PrimaryKeyIndex = CStr(SchemaTable.Rows(0)("INDEX_NAME"))
+                ' The index columns are looked up by index name alone.
+                SchemaTable = DbConn.GetSchema("IndexColumns", New String() {Nothing, PrimaryKeyIndex, Nothing, Nothing, Nothing})
+                If SchemaTable.Rows.Count > 0 Then
+                    PrimaryKey = CStr(SchemaTable.Rows(0)("COLUMN_NAME"))
+                End If
             End If
-        End If
 
-        'mark field as primary key
-        Dim Cols() As DataRow = FieldTable.Select("fld_name='" & PrimaryKey & "'")
-        If Cols.Length > 0 Then CType(Cols.GetValue(0), DataRow)("fld_primarykey") = True
-        Cols = Nothing
+            'mark field as primary key
+            Dim Cols() As DataRow = FieldTable.Select("fld_name='" & PrimaryKey & "'")
+            If Cols.Length > 0 Then CType(Cols.GetValue(0), DataRow)("fld_primarykey") = True
+            Cols = Nothing
 
-        'clean up
-        DbConn.Close()
+        Finally
+            'clean up
+            DbConn.Close()
+        End Try
         FieldTable.TableName = "Fields"
 
         Return FieldTable
