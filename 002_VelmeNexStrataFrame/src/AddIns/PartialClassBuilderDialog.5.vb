@@ -277,107 +277,110 @@ Namespace AddIns
 
             'CONNECT TO DATABASE AND OPEN CONNECTION
             sqlConn = New SqlConnection(ConnectionString)
-            sqlConn.Open()
+            Try
+                sqlConn.Open()
 
-            ' CHANGE THE DATABASE
-            sqlConn.ChangeDatabase(Database)
+                ' CHANGE THE DATABASE
+                sqlConn.ChangeDatabase(Database)
 
-            'LOAD FIELD DETAILS
-            FieldsDataTable = sqlConn.GetSchema("Columns", New String() {Database, TableSchema, TableName, Nothing})
+                'LOAD FIELD DETAILS
+                FieldsDataTable = sqlConn.GetSchema("Columns", New String() {Database, TableSchema, TableName, Nothing})
 
-            DataTypesTable = sqlConn.GetSchema("DataTypes")
+                DataTypesTable = sqlConn.GetSchema("DataTypes")
 
-            ' Sorting the view by ORDINAL_POSITION makes the Fields rows follow the table's column
-            ' order. The loop therefore reads through DefaultView, not Rows.
-            FieldsDataTable.DefaultView.Sort = "ORDINAL_POSITION"
+                ' Sorting the view by ORDINAL_POSITION makes the Fields rows follow the table's column
+                ' order. The loop therefore reads through DefaultView, not Rows.
+                FieldsDataTable.DefaultView.Sort = "ORDINAL_POSITION"
 
-            For x = 0 To FieldsDataTable.DefaultView.Count - 1
+                For x = 0 To FieldsDataTable.DefaultView.Count - 1
 
-                FieldInfo = FieldsDataTable.DefaultView.Item(x).Row
+                    FieldInfo = FieldsDataTable.DefaultView.Item(x).Row
 
-                MyFieldRow = FieldsTable.NewRow
+                    MyFieldRow = FieldsTable.NewRow
 
-                MyFieldRow("fld_name") = FieldInfo("COLUMN_NAME")
-                ' SQL Server descriptions are not read, so the description starts as the column
-                ' name.
-                MyFieldRow("fld_desc") = FieldInfo("COLUMN_NAME")
-                MyFieldRow("fld_comment") = ""
+                    MyFieldRow("fld_name") = FieldInfo("COLUMN_NAME")
+                    ' SQL Server descriptions are not read, so the description starts as the column
+                    ' name.
+                    MyFieldRow("fld_desc") = FieldInfo("COLUMN_NAME")
+                    MyFieldRow("fld_comment") = ""
 
-                FieldType = CStr(FieldInfo("DATA_TYPE"))
+                    FieldType = CStr(FieldInfo("DATA_TYPE"))
 
-                Try
+                    Try
 
-                    ' Select returns an empty array when no type row matches, so indexing (0)
-                    ' throws. The Catch below then maps the column to System.Object, DbType.Object
-                    ' and native type 1 instead of failing the whole table.
-                    FieldRow = DataTypesTable.Select("TypeName='" & FieldType & "'")(0)
+                        ' Select returns an empty array when no type row matches, so indexing (0)
+                        ' throws. The Catch below then maps the column to System.Object, DbType.Object
+                        ' and native type 1 instead of failing the whole table.
+                        FieldRow = DataTypesTable.Select("TypeName='" & FieldType & "'")(0)
 
-                    MyFieldRow("fld_dotnettype") = CStr(FieldRow("DataType"))
+                        MyFieldRow("fld_dotnettype") = CStr(FieldRow("DataType"))
 
-                    ' Any column reported as System.SByte is stored as System.Byte, so the
-                    ' business object property for that column uses the unsigned byte type.
-                    If CStr(MyFieldRow("fld_dotnettype")).Equals("System.SByte", _
-                            StringComparison.OrdinalIgnoreCase) Then
+                        ' Any column reported as System.SByte is stored as System.Byte, so the
+                        ' business object property for that column uses the unsigned byte type.
+                        If CStr(MyFieldRow("fld_dotnettype")).Equals("System.SByte", _
+                                StringComparison.OrdinalIgnoreCase) Then
 
-                        MyFieldRow("fld_dotnettype") = "System.Byte"
+                            MyFieldRow("fld_dotnettype") = "System.Byte"
+
+                        End If
+
+                        ' The SqlParameter is never sent to the server. Setting SqlDbType on it
+                        ' updates its DbType, which turns the provider type code into the
+                        ' provider-neutral DbType stored in fld_type.
+                        sqlParam.SqlDbType = CType(CInt(FieldRow("ProviderDbType")), SqlDbType)
+                        MyFieldRow("fld_type") = sqlParam.DbType
+                        MyFieldRow("fld_nativedbtype") = FieldRow("ProviderDbType")
+
+                    Catch ex As Exception
+                        MyFieldRow("fld_dotnettype") = "System.Object"
+                        MyFieldRow("fld_type") = DbType.Object
+                        MyFieldRow("fld_nativedbtype") = 1
+
+                    End Try
+
+                    MyFieldRow("fld_rank") = FieldInfo("ORDINAL_POSITION")
+                    MyFieldRow("fld_primarykey") = False
+
+                    ' Columns without a character length, such as numeric or date columns, report
+                    ' DBNull here. Their size is stored as 0.
+                    If FieldInfo("CHARACTER_MAXIMUM_LENGTH") Is DBNull.Value Then
+                        MyFieldRow("fld_size") = 0
+                    Else
+                        MyFieldRow("fld_size") = FieldInfo("CHARACTER_MAXIMUM_LENGTH")
+                    End If
+
+
+                    FieldsTable.Rows.Add(MyFieldRow)
+
+                Next
+
+                ' IndexColumns restrictions are catalog, owner, table, constraint and column. The
+                ' catalog, owner and table are given, so every index column of this table is
+                ' returned, not just key columns.
+                FieldsDataTable = sqlConn.GetSchema("IndexColumns", New String() {Database, TableSchema, TableName, Nothing, Nothing})
+                Dim PrimaryKeyArray() As String = GetPrimaryKeyFieldsFromSqlServer(sqlConn, FieldsDataTable)
+
+                For Each PrimaryKeyName In PrimaryKeyArray
+
+                    ' Apostrophes are doubled so a key name such as O'Key cannot end the filter string
+                    ' early. Key names with no matching field row are ignored, and only the first
+                    ' match is flagged.
+                    Dim DataRows As DataRow() = FieldsTable.Select("fld_name='" & Replace(PrimaryKeyName, "'", "''") & "'")
+
+                    If DataRows.Length > 0 Then
+
+                        CType(DataRows.GetValue(0), DataRow)("fld_primarykey") = True
 
                     End If
 
-                    ' The SqlParameter is never sent to the server. Setting SqlDbType on it
-                    ' updates its DbType, which turns the provider type code into the
-                    ' provider-neutral DbType stored in fld_type.
-                    sqlParam.SqlDbType = CType(CInt(FieldRow("ProviderDbType")), SqlDbType)
-                    MyFieldRow("fld_type") = sqlParam.DbType
-                    MyFieldRow("fld_nativedbtype") = FieldRow("ProviderDbType")
+                    DataRows = Nothing
 
-                Catch ex As Exception
-                    MyFieldRow("fld_dotnettype") = "System.Object"
-                    MyFieldRow("fld_type") = DbType.Object
-                    MyFieldRow("fld_nativedbtype") = 1
+                Next PrimaryKeyName
 
-                End Try
-
-                MyFieldRow("fld_rank") = FieldInfo("ORDINAL_POSITION")
-                MyFieldRow("fld_primarykey") = False
-
-                ' Columns without a character length, such as numeric or date columns, report
-                ' DBNull here. Their size is stored as 0.
-                If FieldInfo("CHARACTER_MAXIMUM_LENGTH") Is DBNull.Value Then
-                    MyFieldRow("fld_size") = 0
-                Else
-                    MyFieldRow("fld_size") = FieldInfo("CHARACTER_MAXIMUM_LENGTH")
-                End If
-
-
-                FieldsTable.Rows.Add(MyFieldRow)
-
-            Next
-
-            ' IndexColumns restrictions are catalog, owner, table, constraint and column. Only the
-            ' catalog and table are given, so every index column of tables with this name is
-            ' returned, not just key columns.
-            FieldsDataTable = sqlConn.GetSchema("IndexColumns", New String() {Database, Nothing, TableName, Nothing, Nothing})
-            Dim PrimaryKeyArray() As String = GetPrimaryKeyFieldsFromSqlServer(sqlConn, FieldsDataTable)
-
-            For Each PrimaryKeyName In PrimaryKeyArray
-
-                ' Apostrophes are doubled so a key name such as O'Key cannot end the filter string
-                ' early. Key names with no matching field row are ignored, and only the first
-                ' match is flagged.
-                Dim DataRows As DataRow() = FieldsTable.Select("fld_name='" & Replace(PrimaryKeyName, "'", "''") & "'")
-
-                If DataRows.Length > 0 Then
-
-                    CType(DataRows.GetValue(0), DataRow)("fld_primarykey") = True
-
-                End If
-
-                DataRows = Nothing
-
-            Next PrimaryKeyName
-
-            'CLOSE CONNECTION
-            sqlConn.Close()
+                'CLOSE CONNECTION
+            Finally
+                sqlConn.Close()
+            End Try
 
             FieldsTable.TableName = "Fields"
 
@@ -426,106 +429,109 @@ Namespace AddIns
             FieldsTable.Columns.AddRange(CreateFieldsTableSchema())
 
             'OPEN CONNECTION
-            DBConnection.Open()
+            Try
+                DBConnection.Open()
 
-            ' CHANGE THE DATABASE
-            DBConnection.ChangeDatabase(Database)
+                ' CHANGE THE DATABASE
+                DBConnection.ChangeDatabase(Database)
 
-            'LOAD FIELD DETAILS
-            FieldsDataTable = DBConnection.GetSchema("Columns", New String() {Database, TableSchema, TableName, Nothing})
+                'LOAD FIELD DETAILS
+                FieldsDataTable = DBConnection.GetSchema("Columns", New String() {Database, TableSchema, TableName, Nothing})
 
-            DataTypesTable = DBConnection.GetSchema("DataTypes")
+                DataTypesTable = DBConnection.GetSchema("DataTypes")
 
-            FieldsDataTable.DefaultView.Sort = "ORDINAL_POSITION"
+                FieldsDataTable.DefaultView.Sort = "ORDINAL_POSITION"
 
-            For x = 0 To FieldsDataTable.DefaultView.Count - 1
+                For x = 0 To FieldsDataTable.DefaultView.Count - 1
 
-                FieldInfo = FieldsDataTable.DefaultView.Item(x).Row
+                    FieldInfo = FieldsDataTable.DefaultView.Item(x).Row
 
-                MyFieldRow = FieldsTable.NewRow
+                    MyFieldRow = FieldsTable.NewRow
 
-                MyFieldRow("fld_name") = FieldInfo("COLUMN_NAME")
-                ' Empty or null remarks fall back to the column name, so fld_desc always has a
-                ' value.
-                If FieldInfo.IsNull("REMARKS") OrElse String.IsNullOrEmpty(CStr(FieldInfo("REMARKS"))) Then
+                    MyFieldRow("fld_name") = FieldInfo("COLUMN_NAME")
+                    ' Empty or null remarks fall back to the column name, so fld_desc always has a
+                    ' value.
+                    If FieldInfo.IsNull("REMARKS") OrElse String.IsNullOrEmpty(CStr(FieldInfo("REMARKS"))) Then
 
-                    MyFieldRow("fld_desc") = FieldInfo("COLUMN_NAME")
+                        MyFieldRow("fld_desc") = FieldInfo("COLUMN_NAME")
 
-                Else
+                    Else
 
-                    MyFieldRow("fld_desc") = FieldInfo("REMARKS")
+                        MyFieldRow("fld_desc") = FieldInfo("REMARKS")
 
-                End If
+                    End If
 
-                MyFieldRow("fld_comment") = ""
+                    MyFieldRow("fld_comment") = ""
 
-                FieldType = CInt(FieldInfo("PROVIDER_TYPE"))
+                    FieldType = CInt(FieldInfo("PROVIDER_TYPE"))
 
-                Try
+                    Try
 
-                    ' A missing PROVIDER_TYPE row makes (0) throw. The Catch then applies the same
-                    ' System.Object fallback used for SQL Server.
-                    FieldRow = DataTypesTable.Select("PROVIDER_TYPE=" & CStr(FieldType) & "")(0)
+                        ' A missing PROVIDER_TYPE row makes (0) throw. The Catch then applies the same
+                        ' System.Object fallback used for SQL Server.
+                        FieldRow = DataTypesTable.Select("PROVIDER_TYPE=" & CStr(FieldType) & "")(0)
 
-                    MyFieldRow("fld_dotnettype") = CStr(FieldRow("FRAMEWORK_TYPE"))
+                        MyFieldRow("fld_dotnettype") = CStr(FieldRow("FRAMEWORK_TYPE"))
 
-                    ' DbType is read only after DB2Type is set, so fld_type follows the provider
-                    ' type just assigned.
-                    DBParameterNativeType.SetValue(DBParameter, FieldRow("PROVIDER_TYPE"), Nothing)
+                        ' DbType is read only after DB2Type is set, so fld_type follows the provider
+                        ' type just assigned.
+                        DBParameterNativeType.SetValue(DBParameter, FieldRow("PROVIDER_TYPE"), Nothing)
 
-                    MyFieldRow("fld_type") = DBParameter.DbType
-                    MyFieldRow("fld_nativedbtype") = FieldRow("PROVIDER_TYPE")
-
-
-                Catch ex As Exception
-
-                    MyFieldRow("fld_dotnettype") = "System.Object"
-                    MyFieldRow("fld_type") = DbType.Object
-                    MyFieldRow("fld_nativedbtype") = 1
-
-                End Try
-
-                MyFieldRow("fld_rank") = FieldInfo("ORDINAL_POSITION")
-                MyFieldRow("fld_primarykey") = False
-
-                If FieldInfo.IsNull("COLUMN_SIZE") Then
-
-                    MyFieldRow("fld_size") = 0
-
-                Else
-
-                    MyFieldRow("fld_size") = FieldInfo("COLUMN_SIZE")
-
-                End If
+                        MyFieldRow("fld_type") = DBParameter.DbType
+                        MyFieldRow("fld_nativedbtype") = FieldRow("PROVIDER_TYPE")
 
 
-                FieldsTable.Rows.Add(MyFieldRow)
+                    Catch ex As Exception
 
-            Next
+                        MyFieldRow("fld_dotnettype") = "System.Object"
+                        MyFieldRow("fld_type") = DbType.Object
+                        MyFieldRow("fld_nativedbtype") = 1
 
-            ' The PrimaryKeys collection takes catalog, schema and table, so keys are matched
-            ' within the requested schema only.
-            FieldsDataTable = DBConnection.GetSchema("PrimaryKeys", New String() {Database, TableSchema, TableName})
+                    End Try
 
-            For Each PrimaryKeyRow In FieldsDataTable.Rows
+                    MyFieldRow("fld_rank") = FieldInfo("ORDINAL_POSITION")
+                    MyFieldRow("fld_primarykey") = False
 
-                ' Apostrophes are doubled for the Select filter. Only the first field with this
-                ' name is marked as a key.
-                Dim DataRows As DataRow() = FieldsTable.Select("fld_name='" & _
-                                Replace(CStr(PrimaryKeyRow("COLUMN_NAME")), "'", "''") & "'")
+                    If FieldInfo.IsNull("COLUMN_SIZE") Then
 
-                If DataRows.Length > 0 Then
+                        MyFieldRow("fld_size") = 0
 
-                    CType(DataRows.GetValue(0), DataRow)("fld_primarykey") = True
+                    Else
 
-                End If
+                        MyFieldRow("fld_size") = FieldInfo("COLUMN_SIZE")
 
-                DataRows = Nothing
+                    End If
 
-            Next PrimaryKeyRow
 
-            'CLOSE CONNECTION
-            DBConnection.Close()
+                    FieldsTable.Rows.Add(MyFieldRow)
+
+                Next
+
+                ' The PrimaryKeys collection takes catalog, schema and table, so keys are matched
+                ' within the requested schema only.
+                FieldsDataTable = DBConnection.GetSchema("PrimaryKeys", New String() {Database, TableSchema, TableName})
+
+                For Each PrimaryKeyRow In FieldsDataTable.Rows
+
+                    ' Apostrophes are doubled for the Select filter. Only the first field with this
+                    ' name is marked as a key.
+                    Dim DataRows As DataRow() = FieldsTable.Select("fld_name='" & _
+                                    Replace(CStr(PrimaryKeyRow("COLUMN_NAME")), "'", "''") & "'")
+
+                    If DataRows.Length > 0 Then
+
+                        CType(DataRows.GetValue(0), DataRow)("fld_primarykey") = True
+
+                    End If
+
+                    DataRows = Nothing
+
+                Next PrimaryKeyRow
+
+                'CLOSE CONNECTION
+            Finally
+                DBConnection.Close()
+            End Try
 
             FieldsTable.TableName = "Fields"
 
