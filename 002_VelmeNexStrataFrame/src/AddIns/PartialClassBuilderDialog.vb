@@ -214,13 +214,14 @@ Partial Public Class PartialClassBuilderDialog
             Language = CodeLanguage.VB
          End If
 
-         Dim frmException As New PartialClassBuilderExceptionDialog(BOPK, FieldName, Language)
+         Using frmException As New PartialClassBuilderExceptionDialog(BOPK, FieldName, Language)
 
-         ' The field list is reloaded only when the exception dialog returns OK. Cancelling leaves
-         ' it as it was.
-         If frmException.ShowDialog() = DialogResult.OK Then
-            Me.PopulateFieldsList(BOPK)
-         End If
+            ' The field list is reloaded only when the exception dialog returns OK. Cancelling leaves
+            ' it as it was.
+            If frmException.ShowDialog() = DialogResult.OK Then
+               Me.PopulateFieldsList(BOPK)
+            End If
+         End Using
       Catch ex As Exception
          Me.ShowErrorDialog(ex)
       End Try
