@@ -83,6 +83,7 @@ Public Class PartialClassBuilderExceptionDialog
         ' Cancelling the key dialog yields an empty string, the same as declining to set up
         ' preferences.
         If SecurityKeyDialog.ShowDialog = Windows.Forms.DialogResult.OK Then returnedKey = SecurityKeyDialog.SelectedKey Else returnedKey = String.Empty
+        SecurityKeyDialog.Dispose()
 
         Return returnedKey
 
