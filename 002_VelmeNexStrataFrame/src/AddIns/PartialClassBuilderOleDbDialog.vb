@@ -90,10 +90,13 @@ Public Class PartialClassBuilderOleDbDialog
 
         ' BuildDatabaseNode reads the schema through _Connection, so it must run after Open and
         ' before Close.
-        nodDatabase.Nodes.Add(BuildDatabaseNode)
+        Try
+            nodDatabase.Nodes.Add(BuildDatabaseNode)
+        Finally
+            _Connection.Close()
+        End Try
 
         tvTables.Nodes.Add(nodDatabase)
-        _Connection.Close()
 
 
     End Sub
