@@ -97,28 +97,31 @@ Public Class PartialClassBuilderOracleDialog
         End Try
 
 
-        oTable = _Connection.GetSchema("Tables")
-        ' Only user tables are kept, and each distinct OWNER becomes one schema node.
-        oTable.DefaultView.RowFilter = "TYPE='User'"
+        Try
+            oTable = _Connection.GetSchema("Tables")
+            ' Only user tables are kept, and each distinct OWNER becomes one schema node.
+            oTable.DefaultView.RowFilter = "TYPE='User'"
 
-        ' find all the databases
-        For i = 0 To oTable.DefaultView.Count - 1
-            oRow = CType(oTable.DefaultView(i).Row, DataRow)
+            ' find all the databases
+            For i = 0 To oTable.DefaultView.Count - 1
+                oRow = CType(oTable.DefaultView(i).Row, DataRow)
 
-            ' Each owner is added once, in the order it first appears.
-            If Not (schemas.Contains(CStr(oRow.Item("OWNER")))) Then
-                schemas.Add(CStr(oRow.Item("OWNER")))
-            End If
-        Next
+                ' Each owner is added once, in the order it first appears.
+                If Not (schemas.Contains(CStr(oRow.Item("OWNER")))) Then
+                    schemas.Add(CStr(oRow.Item("OWNER")))
+                End If
+            Next
 
-        For Each databaseName As String In schemas
-            ' BuildDatabaseNode queries _Connection again, so every node must be built before the
-            ' Close below.
-            oServerNode.Nodes.Add(BuildDatabaseNode(databaseName))
-        Next
-        tvTables.Nodes.Add(oServerNode)
+            For Each databaseName As String In schemas
+                ' BuildDatabaseNode queries _Connection again, so every node must be built before the
+                ' Close below.
+                oServerNode.Nodes.Add(BuildDatabaseNode(databaseName))
+            Next
+            tvTables.Nodes.Add(oServerNode)
 
-        _Connection.Close()
+        Finally
+            _Connection.Close()
+        End Try
     End Sub
 
     Private Function BuildDatabaseNode(ByVal TableSpace As String) As TreeNode
