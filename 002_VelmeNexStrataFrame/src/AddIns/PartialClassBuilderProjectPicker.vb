@@ -50,6 +50,8 @@ Public Class PartialClassBuilderProjectPicker
         If myForm.ShowDialog() = DialogResult.OK Then
             PopulateList()
         End If
+        myForm.Close()
+        myForm.Dispose()
     End Sub
 
     Private Sub SetButtonsEnabled()
