@@ -51,8 +51,12 @@ Public Class PartialClassBuilderResultsForm
         If _CloseCount >= SecondsToClose Then
             ' Passing -1 for both due time and period stops any further callbacks, so the close is
             ' requested only once.
-            _CloseTimer.Change(-1, -1)
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            ' The dialog result is set on the thread that owns the form.
+            Try
+                _CloseTimer.Change(-1, -1)
+                Me.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf Me.CloseFromTimer))
+            Catch
+            End Try
         Else
             SetCloseLabel("Form closing in: " & (SecondsToClose - _CloseCount).ToString & "s")
             _CloseCount += 1
@@ -138,6 +142,15 @@ Public Class PartialClassBuilderResultsForm
     Private Sub PartialClassBuilderResultsForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         RemoveHandlers()
+        If _CloseTimer IsNot Nothing Then
+            _CloseTimer.Dispose()
+        End If
+
+    End Sub
+
+    Private Sub CloseFromTimer()
+
+        Me.DialogResult = Windows.Forms.DialogResult.OK
 
     End Sub
 
