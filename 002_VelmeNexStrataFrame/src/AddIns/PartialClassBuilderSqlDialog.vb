@@ -82,21 +82,24 @@ Public Class PartialClassBuilderSqlDialog
             Exit Sub
         End Try
 
-        Dim Databases As DataTable = _Connection.GetSchema("Databases")
-        Dim rRow As DataRow
+        Try
+            Dim Databases As DataTable = _Connection.GetSchema("Databases")
+            Dim rRow As DataRow
 
-        For Each rRow In Databases.Rows
-            ' Each call switches the one open connection to that database, so databases are read
-            ' one after another.
-            ServerNode.Nodes.Add(BuildDatabaseNode(CStr(rRow(0))))
-        Next
+            For Each rRow In Databases.Rows
+                ' Each call switches the one open connection to that database, so databases are read
+                ' one after another.
+                ServerNode.Nodes.Add(BuildDatabaseNode(CStr(rRow(0))))
+            Next
 
-        tvTables.TreeViewNodeSorter = New TreeNodeComparer(True)
+            tvTables.TreeViewNodeSorter = New TreeNodeComparer(True)
 
-        tvTables.Sort()
-        tvTables.Nodes.Add(ServerNode)
+            tvTables.Sort()
+            tvTables.Nodes.Add(ServerNode)
 
-        _Connection.Close()
+        Finally
+            _Connection.Close()
+        End Try
 
     End Sub
 
