@@ -117,6 +117,7 @@ Public Class PartialClassTypeFinder
         Dim c As New VelmeNex.StrataFrame.Extensibility.SystemTypeStringConverter
         Dim searchValue As String
         Dim position As Integer
+        Dim addedTags As New Dictionary(Of String, Boolean)
 
         ' An empty search is rejected before the type list is loaded; whitespace is still
         ' searched.
@@ -153,7 +154,7 @@ Public Class PartialClassTypeFinder
                 item.SubItems.Add(c.ConvertToString(searchValue))
                 ' The namespace is the text before the last dot: "System.Collections.Generic.List"
                 ' gives "System.Collections.Generic".
-                item.SubItems.Add(searchValue.Substring(0, position))
+                item.SubItems.Add(searchValue.Substring(0, Math.Max(position, 0)))
                 item.SubItems.Add(CInt(AssemblyType).ToString())
 
                 ' For nested types ("+"), the tag keeps the text up to the last dot and appends
@@ -164,7 +165,8 @@ Public Class PartialClassTypeFinder
 
                 item.Tag = searchValue
                 'Make sure it isn't there
-                If lvEnums.Items.IndexOf(item) = -1 Then
+                If Not addedTags.ContainsKey(searchValue) Then
+                    addedTags.Add(searchValue, True)
                     lvEnums.Items.Add(item)
                 End If
 
