@@ -44,26 +44,29 @@ Namespace AddIns.Wizards
 
         Public Sub RunStarted(ByVal automationObject As Object, ByVal replacementsDictionary As System.Collections.Generic.Dictionary(Of String, String), ByVal runKind As Microsoft.VisualStudio.TemplateWizard.WizardRunKind, ByVal customParams() As Object) Implements Microsoft.VisualStudio.TemplateWizard.IWizard.RunStarted
             Dim templateDlg As New GenericBBSWizardDialog(CType(automationObject, DTE2))
+            Try
 
-            If templateDlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                ' Dictionary.Add throws on a key already present, so each token is added only once
-                ' per run.
-                replacementsDictionary.Add("$BBS_BO_FullNameToUse$", templateDlg.ReportingBusinessObjectFullName)
-                replacementsDictionary.Add("$Source_Namespace$", templateDlg.ReportingNamespace)
-                replacementsDictionary.Add("$Source_BusinessObject_FullName$", templateDlg.SourceBusinessObjectFullName)
-                replacementsDictionary.Add("$BO_Name_Only$", templateDlg.BusinessObjectNameOnly)
-                _AllowBBS = templateDlg.IsBBSNeeded
-                _AllowBO = templateDlg.IsBusinessObjectNeeded
-                _AllowNamespace = templateDlg.UseNamespace
+                If templateDlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                    ' Dictionary.Add throws on a key already present, so each token is added only once
+                    ' per run.
+                    replacementsDictionary.Add("$BBS_BO_FullNameToUse$", templateDlg.ReportingBusinessObjectFullName)
+                    replacementsDictionary.Add("$Source_Namespace$", templateDlg.ReportingNamespace)
+                    replacementsDictionary.Add("$Source_BusinessObject_FullName$", templateDlg.SourceBusinessObjectFullName)
+                    replacementsDictionary.Add("$BO_Name_Only$", templateDlg.BusinessObjectNameOnly)
+                    _AllowBBS = templateDlg.IsBBSNeeded
+                    _AllowBO = templateDlg.IsBusinessObjectNeeded
+                    _AllowNamespace = templateDlg.UseNamespace
 
-            Else
-                ' This exception makes Visual Studio stop adding the item instead of treating it
-                ' as a failure.
-                Throw New WizardCancelledException("The user has cancelled the wizard.")
-            End If
+                Else
+                    ' This exception makes Visual Studio stop adding the item instead of treating it
+                    ' as a failure.
+                    Throw New WizardCancelledException("The user has cancelled the wizard.")
+                End If
 
-            templateDlg.Close()
-            templateDlg.Dispose()
+            Finally
+                templateDlg.Close()
+                templateDlg.Dispose()
+            End Try
             Return
 
         End Sub
