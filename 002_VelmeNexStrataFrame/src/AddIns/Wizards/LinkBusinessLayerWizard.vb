@@ -38,19 +38,20 @@ Public Class LinkBusinessLayerWizard
     End Sub
 
     Public Sub RunStarted(ByVal automationObject As Object, ByVal replacementsDictionary As System.Collections.Generic.Dictionary(Of String, String), ByVal runKind As Microsoft.VisualStudio.TemplateWizard.WizardRunKind, ByVal customParams() As Object) Implements IWizard.RunStarted
-        Dim dlg As New LinkBusinessLayerDialog
+        Using dlg As New LinkBusinessLayerDialog
 
-        ' Cancelling does not throw. The template run goes on, but every item is skipped and no
-        ' placeholders are added.
-        If dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            _ContinueWithAdd = True
+            ' Cancelling does not throw. The template run goes on, but every item is skipped and no
+            ' placeholders are added.
+            If dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                _ContinueWithAdd = True
 
-            ' Full type names from the dialog are substituted as they are into the template's
-            ' placeholders.
-            replacementsDictionary.Add("$TTable1$", dlg.Table1Type)
-            replacementsDictionary.Add("$TTable2$", dlg.Table2Type)
-            replacementsDictionary.Add("$TTableLink$", dlg.TableLinkType)
-        End If
+                ' Full type names from the dialog are substituted as they are into the template's
+                ' placeholders.
+                replacementsDictionary.Add("$TTable1$", dlg.Table1Type)
+                replacementsDictionary.Add("$TTable2$", dlg.Table2Type)
+                replacementsDictionary.Add("$TTableLink$", dlg.TableLinkType)
+            End If
+        End Using
     End Sub
 
     Public Function ShouldAddProjectItem(ByVal filePath As String) As Boolean Implements IWizard.ShouldAddProjectItem
