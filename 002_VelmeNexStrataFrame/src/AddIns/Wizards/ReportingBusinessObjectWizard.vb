@@ -50,6 +50,8 @@ Public Class ReportingBusinessObjectWizard
             _AllowBO = dlg.IsBusinessObjectNeeded
         Else
             ' Throwing stops the whole template, so nothing is added on cancel.
+            dlg.Close()
+            dlg.Dispose()
             Throw New WizardCancelledException("The user has cancelled the wizard.")
         End If
 
