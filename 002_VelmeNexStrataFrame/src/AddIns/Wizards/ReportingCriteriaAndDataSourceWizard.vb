@@ -20,21 +20,24 @@ Public Class ReportingCriteriaAndDataSourceWizard
 
         ' CType throws InvalidCastException if the host's automation object is not a DTE2.
         Dim _dialog As New ReportingCriteriaAndDataSourceWizardDialog(CType(automationObject, DTE2))
+        Try
 
-        If _dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            If _dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
-            ' Keys must match the template's placeholders, dollar signs included; Add throws if a
-            ' key is already present.
-            replacementsDictionary.Add("$Reporting_Namespace$", _dialog.ReportingNamespace)
-            replacementsDictionary.Add("$DataSource_Privates$", _dialog.DataSourcePrivates)
-            replacementsDictionary.Add("$DataSource_Properties$", _dialog.DataSourceProperties)
-        Else
-            ' Throwing WizardCancelledException makes the template host abort creating the item.
-            Throw New Microsoft.VisualStudio.TemplateWizard.WizardCancelledException("The user has cancelled the wizard.")
-        End If
+                ' Keys must match the template's placeholders, dollar signs included; Add throws if a
+                ' key is already present.
+                replacementsDictionary.Add("$Reporting_Namespace$", _dialog.ReportingNamespace)
+                replacementsDictionary.Add("$DataSource_Privates$", _dialog.DataSourcePrivates)
+                replacementsDictionary.Add("$DataSource_Properties$", _dialog.DataSourceProperties)
+            Else
+                ' Throwing WizardCancelledException makes the template host abort creating the item.
+                Throw New Microsoft.VisualStudio.TemplateWizard.WizardCancelledException("The user has cancelled the wizard.")
+            End If
 
-        _dialog.Close()
-        _dialog.Dispose()
+        Finally
+            _dialog.Close()
+            _dialog.Dispose()
+        End Try
 
 
     End Sub
