@@ -153,6 +153,9 @@ namespace VelmeNex.StrataFrame.Host
         public Items ProjectItems { get; private set; }
         public short FileCount { get { return 1; } }
         public string get_FileNames(short index) { return Path; }
+
+        /// <summary>The stand-in has no solution folders, so no item holds a project.</summary>
+        public Proj SubProject { get { return null; } }
     }
 
     /// <summary>An open document: the file's text in a buffer, written back by Save.</summary>

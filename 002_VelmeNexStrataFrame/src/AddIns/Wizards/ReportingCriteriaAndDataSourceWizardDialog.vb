@@ -43,6 +43,7 @@ Namespace AddIns.Wizards
         End Sub
 
         Private Sub bwSearch_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwSearch.RunWorkerCompleted
+            If e.Error IsNot Nothing Then ErrorBox("Scan Failed", e.Error.Message, Me)
             LoadBusinessBindingSources()
             Me.ReportWizard.SetActivePage(PageBBS)
             ' PageSearch disabled Finish while the scan ran.
@@ -52,7 +53,7 @@ Namespace AddIns.Wizards
         Private Sub PageSearch_PageActivated(ByVal e As PageEventArgs) Handles PageSearch.PageActivated
             Me.ReportWizard.SetNavigationButtonStatus(WizardNavigationButtons.Finish, WizardNavigationButtonStatus.Disabled)
             Me.ReportWizard.SetNavigationButtonStatus(WizardNavigationButtons.Next, WizardNavigationButtonStatus.Disabled)
-            Me.bwSearch.RunWorkerAsync()
+            If Not Me.bwSearch.IsBusy Then Me.bwSearch.RunWorkerAsync()
         End Sub
 
         Private Sub bwSearch_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwSearch.DoWork
@@ -72,7 +73,7 @@ Namespace AddIns.Wizards
                 e.CancelNavigation = True
             End If
 
-            If e.CancelNavigation = False Then
+            If e.CancelNavigation = False AndAlso Not Me.bwSearch.IsBusy Then
                 ' This runs before the scan on PageSearch, so the list holds the previous scan's
                 ' results until the worker finishes and reloads it.
                 LoadBusinessBindingSources()
@@ -108,6 +109,10 @@ Namespace AddIns.Wizards
                 ' Recurses into folders and nested items before testing the item itself.
                 If Not p.ProjectItems Is Nothing AndAlso p.ProjectItems.Count > 0 Then
                     subitems = EnumerateProjectItems(p.ProjectItems)
+                    If subitems.Count > 0 Then foundItems.AddRange(subitems.ToArray)
+                End If
+                If p.SubProject IsNot Nothing AndAlso p.SubProject.ProjectItems IsNot Nothing Then
+                    subitems = EnumerateProjectItems(p.SubProject.ProjectItems)
                     If subitems.Count > 0 Then foundItems.AddRange(subitems.ToArray)
                 End If
                 ' "CustomerBBS.vb" matches, but "CustomerBBS.Designer.vb" does not, because only
