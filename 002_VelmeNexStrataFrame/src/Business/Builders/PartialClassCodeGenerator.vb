@@ -308,8 +308,8 @@ Namespace Business.Builders
       Loop
       ' Need to remove extra cr / lf's from the end of the string
       ' builder.
-      Do While methodbuilder.Chars(methodbuilder.Length - 1) = ControlChars.Cr _
-      OrElse methodbuilder.Chars(methodbuilder.Length - 1) = ControlChars.Lf
+      Do While methodbuilder.Length > 0 AndAlso (methodbuilder.Chars(methodbuilder.Length - 1) = ControlChars.Cr _
+      OrElse methodbuilder.Chars(methodbuilder.Length - 1) = ControlChars.Lf)
         methodbuilder.Length -= 1
       Loop
 
