@@ -7,11 +7,11 @@ Imports VelmeNex.StrataFrame.Business.Builders
 ''' </summary>
 Public Class GeneratorTests
 
-    Private Shared Function CustomerParameters(ByVal Language As CodeLanguage, Optional ByVal NameTrim As PropertyTrimOptions = PropertyTrimOptions.None) As PartialClassBuildParameters
+    Private Shared Function CustomerParameters(ByVal Language As CodeLanguage, Optional ByVal NameTrim As PropertyTrimOptions = PropertyTrimOptions.None, Optional ByVal NameDescription As String = "Name") As PartialClassBuildParameters
         Dim Fields As New DataTable("Fields")
         Fields.Columns.AddRange(PartialClassBuilderDialog.CreateFieldsTableSchema())
         Fields.Rows.Add(New Object() {"cust_pk", "Key", "", 0, 0, True, 4, "", False, "", "System.Int32", CInt(SqlDbType.Int), False, "", 0, 0, False, "", False, "cust_pk", False})
-        Fields.Rows.Add(New Object() {"cust_name", "Name", "", 0, 1, False, 50, "", False, "", "System.String", CInt(SqlDbType.VarChar), False, "", 0, CInt(NameTrim), True, "", False, "cust_name", False})
+        Fields.Rows.Add(New Object() {"cust_name", NameDescription, "", 0, 1, False, 50, "", False, "", "System.String", CInt(SqlDbType.VarChar), False, "", 0, CInt(NameTrim), True, "", False, "cust_name", False})
 
         Dim Parameters As New PartialClassBuildParameters With {
             .ClassName = "CustomerBO", .NamespaceName = "Sales", .Database = "Shop",
@@ -57,11 +57,13 @@ Public Class GeneratorTests
 
     <Fact>
     Public Sub CSharpGeneratorWritesTheMappedClass()
-        Dim Code As String = New PartialClassCodeGeneratorCS(CustomerParameters(CodeLanguage.CSharp)).GeneratePartialClass()
+        Dim Code As String = New PartialClassCodeGeneratorCS(CustomerParameters(CodeLanguage.CSharp, NameDescription:="Customer" & vbCrLf & "name")).GeneratePartialClass()
 
         Assert.Contains("namespace Sales", Code)
         Assert.Contains("partial class CustomerBO", Code)
         Assert.Contains("public System.Int32 cust_pk", Code)
+        ' A line break in a description is written as an escape inside the string literal.
+        Assert.Contains("Description(""Customer\r\nname"")", Code)
         Assert.Contains("""Customers""", Code)
     End Sub
 

@@ -889,7 +889,7 @@ Namespace Business.Builders
                     lcReturn.AppendLine("null;")
 
                     lcReturn.AppendLine("}")
-                Case AllowNullTypeOptions.ReturnAlternateOnNull
+                Case AllowNullTypeOptions.ReturnAlternateOnNull, AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                     lcReturn.Append(lcReturnDeclaration)
 
                     '-- assign current row to temp variable
@@ -1254,16 +1254,11 @@ Namespace Business.Builders
 
                     lcReturn.AppendLine("}")
                 ' For both ReturnAndSet options, the write stores the null replacement as DBNull.
-                ' With no changing events, a value equal to NullReplacementValue goes to the row
-                ' as DBNull.Value. The getter turns DBNull back into the replacement. With a
+                ' A value equal to NullReplacementValue goes to the row as DBNull.Value. The getter turns DBNull back into the replacement. With a
                 ' replacement of -1, setting -1 stores DBNull and reading returns -1.
                 Case AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                     lcReturn.Append("if (value != ")
-                    If Me._ChangingEvents <> FieldEventsOptions.DoNotGenerateEvents Then
-                        lcReturn.Append("(" & FieldInfo.DataType & ")e.FieldValue")
-                    Else
-                        lcReturn.Append(FieldInfo.NullReplacementValue)
-                    End If
+                    lcReturn.Append(FieldInfo.NullReplacementValue)
                     lcReturn.AppendLine(")")
                     lcReturn.AppendLine("{")
 
@@ -1392,6 +1387,11 @@ Namespace Business.Builders
             End If
 
 
+            ' The ReturnAndSet options store their replacement value as DBNull, as an empty
+            ' Nullable is stored, so both take the same branches below.
+            Dim lcHasValue As String = "if (value.HasValue)"
+            If FieldInfo.AllowNullType <> AllowNullTypeOptions.UseNullableGeneric Then lcHasValue = "if (value != " & FieldInfo.NullReplacementValue & ")"
+
             '-- create the serialized item in the stream
             Select Case FieldInfo.AllowNullType
                 ' DoNotAllowNulls and ReturnAlternateOnNull serialize value as given. Neither has
@@ -1404,6 +1404,11 @@ Namespace Business.Builders
                     lcReturn.AppendLine("if (value.HasValue)")
                     lcReturn.AppendLine("{")
                     lcReturn.AppendLine("this.BinaryFormatter.Serialize(loStream, value.Value);")
+                    lcReturn.AppendLine("}")
+                Case AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
+                    lcReturn.AppendLine(lcHasValue)
+                    lcReturn.AppendLine("{")
+                    lcReturn.AppendLine("this.BinaryFormatter.Serialize(loStream, value);")
                     lcReturn.AppendLine("}")
             End Select
 
@@ -1419,16 +1424,20 @@ Namespace Business.Builders
             If Me._ChangedEvents = FieldEventsOptions.SingleEventForAllProperties OrElse Me._ChangedEvents = FieldEventsOptions.UniqueEventForEachProperty Then
                 Select Case FieldInfo.AllowNullType
                     Case AllowNullTypeOptions.DoNotAllowNulls, AllowNullTypeOptions.ReturnAlternateOnNull
-                        lcReturn.Append("if (!loRow[""")
+                        lcReturn.Append("if (!(loRow[""")
                         lcReturn.Append(FieldInfo.Name)
-                        lcReturn.AppendLine("""].Equals(loStream.ToArray())) {llRaiseEvent = true;}")
-                    Case AllowNullTypeOptions.UseNullableGeneric
-                        lcReturn.AppendLine("if (value.HasValue)")
+                        lcReturn.Append("""] is Byte[]) || Convert.ToBase64String((Byte[]) loRow[""")
+                        lcReturn.Append(FieldInfo.Name)
+                        lcReturn.AppendLine("""]) != Convert.ToBase64String(loStream.ToArray())) {llRaiseEvent = true;}")
+                    Case AllowNullTypeOptions.UseNullableGeneric, AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
+                        lcReturn.AppendLine(lcHasValue)
                         lcReturn.AppendLine("{")
 
-                        lcReturn.Append("if (!loRow[""")
+                        lcReturn.Append("if (!(loRow[""")
                         lcReturn.Append(FieldInfo.Name)
-                        lcReturn.AppendLine("""].Equals(loStream.ToArray())) {llRaiseEvent = true;}")
+                        lcReturn.Append("""] is Byte[]) || Convert.ToBase64String((Byte[]) loRow[""")
+                        lcReturn.Append(FieldInfo.Name)
+                        lcReturn.AppendLine("""]) != Convert.ToBase64String(loStream.ToArray())) {llRaiseEvent = true;}")
 
                         lcReturn.AppendLine("}")
                         lcReturn.AppendLine("else")
@@ -1451,8 +1460,8 @@ Namespace Business.Builders
                     lcReturn.Append("[""")
                     lcReturn.Append(FieldInfo.Name)
                     lcReturn.AppendLine("""] = loStream.ToArray();")
-                Case AllowNullTypeOptions.UseNullableGeneric
-                    lcReturn.AppendLine("if (value.HasValue)")
+                Case AllowNullTypeOptions.UseNullableGeneric, AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
+                    lcReturn.AppendLine(lcHasValue)
                     lcReturn.AppendLine("{")
 
                     lcReturn.Append(lcRowReference)
@@ -3259,8 +3268,8 @@ Namespace Business.Builders
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Protected Overrides Function PrepText(ByVal Text As String) As String
 
-            '-- normalize all line breaks to vbCrLf
-            PrepText = String.Join(vbCrLf, Text.Split(New String() {vbCrLf, vbCr, vbLf, vbFormFeed, ControlChars.CrLf, vbVerticalTab}, StringSplitOptions.None))
+            '-- normalize all line breaks to the C# \r\n escape sequence
+            PrepText = String.Join("\r\n", Text.Split(New String() {vbCrLf, vbCr, vbLf, vbFormFeed, ControlChars.CrLf, vbVerticalTab}, StringSplitOptions.None))
 
             '-- prep the text for a double quote
             PrepText = PrepText.Replace("""", "\""")
