@@ -56,6 +56,36 @@ Public Class GeneratorTests
     End Sub
 
     <Fact>
+    Public Sub ReturnAndSetAlternateFieldsKeepTheirTypeAndStoreTheirValue()
+        Dim Parameters As PartialClassBuildParameters = CustomerParameters(CodeLanguage.VB)
+        Dim Fields As New DataTable("Fields")
+        Fields.Columns.AddRange(PartialClassBuilderDialog.CreateFieldsTableSchema())
+        ' A serialized field that allows deleted rows and a plain one, both storing -1 as NULL.
+        Fields.Rows.Add(New Object() {"cust_tags", "Tags", "", 0, 2, False, 16, "", True, "", "System.Int32", CInt(SqlDbType.VarBinary), True, "-1", CInt(AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType), 0, False, "", False, "cust_tags", False})
+        Fields.Rows.Add(New Object() {"cust_rank", "Rank", "", 0, 3, False, 4, "", False, "", "System.Int32", CInt(SqlDbType.Int), False, "-1", CInt(AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType), 0, False, "", False, "cust_rank", False})
+        Parameters.Fields = New PartialClassBuilderFieldInfoCollection()
+        For Each Row As DataRow In Fields.Rows
+            Parameters.Fields.Add(Row)
+        Next
+        Parameters.AccessingEvents = FieldEventsOptions.SingleEventForAllProperties
+        Parameters.ChangingEvents = FieldEventsOptions.SingleEventForAllProperties
+        Parameters.ChangedEvents = FieldEventsOptions.SingleEventForAllProperties
+        Dim VB As String = New PartialClassCodeGeneratorVB(Parameters).GeneratePartialClass().Replace(vbCrLf, vbLf)
+        Parameters.Language = CodeLanguage.CSharp
+        Dim CS As String = New PartialClassCodeGeneratorCS(Parameters).GeneratePartialClass().Replace(vbCrLf, vbLf)
+
+        ' The properties are plain Int32, so no getter may return a Nullable.
+        Assert.DoesNotContain("Nullable", VB)
+        Assert.Contains("If value <> -1 Then" & vbLf & "Me.BinaryFormatter.Serialize(loStream, value)", VB)
+        Assert.Contains("if (value != -1)" & vbLf & "{" & vbLf & "this.BinaryFormatter.Serialize(loStream, value);", CS)
+        ' Only the replacement value is stored as NULL, whatever the changing handler did.
+        Assert.Contains("if (value != -1)" & vbLf & "{" & vbLf & "loRow[""cust_rank""] = value;", CS)
+        ' Serialized bytes are compared by content, so setting the same value raises no event.
+        Assert.Contains("Convert.ToBase64String(loStream.ToArray())", VB)
+        Assert.Contains("Convert.ToBase64String(loStream.ToArray())", CS)
+    End Sub
+
+    <Fact>
     Public Sub CSharpGeneratorWritesTheMappedClass()
         Dim Code As String = New PartialClassCodeGeneratorCS(CustomerParameters(CodeLanguage.CSharp, NameDescription:="Customer" & vbCrLf & "name")).GeneratePartialClass()
 

@@ -322,8 +322,7 @@ Namespace Business.Builders
 
                 'Getting the value from the database was stored in a variable, now return that 
                 'value unless the developer has overwritten it in a field accessing event
-                If FieldInfo.AllowNullType = AllowNullTypeOptions.ReturnAlternateOnNull OrElse _
-                        FieldInfo.AllowNullType = AllowNullTypeOptions.DoNotAllowNulls Then
+                If FieldInfo.AllowNullType <> AllowNullTypeOptions.UseNullableGeneric Then
                     lcCode.Append("Return CType(e.ValueToReturn, ")
                     lcCode.Append(CorrectDataType(FieldInfo.DataType))
                     lcCode.AppendLine(")")
@@ -465,8 +464,7 @@ Namespace Business.Builders
 
                 'Getting the value from the database was stored in a variable, now return that 
                 'value unless the developer has overwritten it in a field accessing event
-                If FieldInfo.AllowNullType = AllowNullTypeOptions.ReturnAlternateOnNull OrElse _
-                        FieldInfo.AllowNullType = AllowNullTypeOptions.DoNotAllowNulls Then
+                If FieldInfo.AllowNullType <> AllowNullTypeOptions.UseNullableGeneric Then
                     lcCode.Append("Return CType(e.ValueToReturn, ")
                     lcCode.Append(CorrectDataType(FieldInfo.DataType))
                     lcCode.AppendLine(")")
@@ -537,7 +535,9 @@ Namespace Business.Builders
                     lcCode.AppendLine("Nothing")
                     lcCode.AppendLine("End Try")
 
-                Case AllowNullTypeOptions.ReturnAlternateOnNull
+                Case AllowNullTypeOptions.ReturnAlternateOnNull, _
+                        AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, _
+                        AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                     lcCode.Append(lcReturnVariable)
                     lcCode.AppendLine("loRow = Me.CurrentRow")
                     lcCode.AppendLine("If loRow.RowState = DataRowState.Deleted Then")
@@ -621,8 +621,7 @@ Namespace Business.Builders
 
                 'Getting the value from the database was stored in a variable, now return that 
                 'value unless the developer has overwritten it in a field accessing event
-                If FieldInfo.AllowNullType = AllowNullTypeOptions.ReturnAlternateOnNull OrElse _
-                        FieldInfo.AllowNullType = AllowNullTypeOptions.DoNotAllowNulls Then
+                If FieldInfo.AllowNullType <> AllowNullTypeOptions.UseNullableGeneric Then
                     lcCode.Append("Return CType(e.ValueToReturn, ")
                     lcCode.Append(CorrectDataType(FieldInfo.DataType))
                     lcCode.AppendLine(")")
@@ -876,6 +875,18 @@ Namespace Business.Builders
                     lcCode.AppendLine("If value.HasValue Then")
                     lcCode.AppendLine("Me.BinaryFormatter.Serialize(loStream, value.Value)")
                     lcCode.AppendLine("End If")
+                Case AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType
+                    lcCode.Append("If value IsNot ")
+                    lcCode.Append(FieldInfo.NullReplacementValue)
+                    lcCode.AppendLine(" Then")
+                    lcCode.AppendLine("Me.BinaryFormatter.Serialize(loStream, value)")
+                    lcCode.AppendLine("End If")
+                Case AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
+                    lcCode.Append("If value <> ")
+                    lcCode.Append(FieldInfo.NullReplacementValue)
+                    lcCode.AppendLine(" Then")
+                    lcCode.AppendLine("Me.BinaryFormatter.Serialize(loStream, value)")
+                    lcCode.AppendLine("End If")
             End Select
 
             'If the events for setting fields are raised then add a lines of code 
@@ -886,15 +897,19 @@ Namespace Business.Builders
                 Select Case FieldInfo.AllowNullType
                     Case AllowNullTypeOptions.DoNotAllowNulls, _
                             AllowNullTypeOptions.ReturnAlternateOnNull
-                        lcCode.Append("If Not loRow.Item(""")
+                        lcCode.Append("If Not (TypeOf loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine(""").Equals(loStream.ToArray()) Then llRaiseEvent = True")
+                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
+                        lcCode.Append(FieldInfo.Name)
+                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
 
                     Case AllowNullTypeOptions.UseNullableGeneric
                         lcCode.AppendLine("If value.HasValue Then")
-                        lcCode.Append("If Not loRow.Item(""")
+                        lcCode.Append("If Not (TypeOf loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine(""").Equals(loStream.ToArray()) Then llRaiseEvent = True")
+                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
+                        lcCode.Append(FieldInfo.Name)
+                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
                         lcCode.AppendLine("Else")
                         lcCode.Append("If Not loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
@@ -905,9 +920,11 @@ Namespace Business.Builders
                         lcCode.Append("If value IsNot ")
                         lcCode.Append(FieldInfo.NullReplacementValue)
                         lcCode.AppendLine(" Then")
-                        lcCode.Append("If Not loRow.Item(""")
+                        lcCode.Append("If Not (TypeOf loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine(""").Equals(loStream.ToArray()) Then llRaiseEvent = True")
+                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
+                        lcCode.Append(FieldInfo.Name)
+                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
                         lcCode.AppendLine("Else")
                         lcCode.Append("If Not loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
@@ -918,9 +935,11 @@ Namespace Business.Builders
                         lcCode.Append("If value <> ")
                         lcCode.Append(FieldInfo.NullReplacementValue)
                         lcCode.AppendLine(" Then")
-                        lcCode.Append("If Not loRow.Item(""")
+                        lcCode.Append("If Not (TypeOf loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine(""").Equals(loStream.ToArray()) Then llRaiseEvent = True")
+                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
+                        lcCode.Append(FieldInfo.Name)
+                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
                         lcCode.AppendLine("Else")
                         lcCode.Append("If Not loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
