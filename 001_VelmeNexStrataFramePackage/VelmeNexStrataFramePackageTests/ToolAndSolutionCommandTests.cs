@@ -238,7 +238,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
             });
             string header = Delimiter + "\r\n' Copyright Sample Ltd.\r\n" + Delimiter + "\r\n\r\n";
             Assert.Equal(header + "Module Start\nEnd Module\n", File.ReadAllText(Path.Combine(sample, "Start.vb")));
-            Assert.Equal(header + "\n\nPublic Class Order\nEnd Class\n", File.ReadAllText(Path.Combine(sample, "Models", "Order.vb")));
+            Assert.Equal(header + "Public Class Order\nEnd Class\n", File.ReadAllText(Path.Combine(sample, "Models", "Order.vb")));
             Assert.Equal("notes\n", File.ReadAllText(Path.Combine(sample, "Notes.txt")));
         }
 

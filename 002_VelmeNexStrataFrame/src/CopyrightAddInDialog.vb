@@ -13,6 +13,7 @@ Public Class CopyrightAddInDialog
     Private _ProgressMax As Integer
     Private _DTE As DTE2
     Private _IsComplete As Boolean = False
+    Private _CopyrightText As String
 
     ''' <summary>
     ''' Existing headers are found only where a whole line equals this text exactly, so changing it
@@ -44,6 +45,8 @@ Public Class CopyrightAddInDialog
         ' The close box is hidden while the worker runs, and Complete restores it.
         ControlBox = False
         _IsComplete = False
+        _ProgressCurrent = 0
+        _CopyrightText = txtCopyright.Text
 
         thread.Start()
 
@@ -151,6 +154,7 @@ Public Class CopyrightAddInDialog
 
             'check to see if its a class
             If (Item.Name.EndsWith(".vb") = True) Then
+                IncrementProgress(Item.Name)
                 ' Files that were already open leave win as Nothing. The Close call then throws
                 ' and is ignored, so those windows stay open.
                 If (Item.IsOpen(Constants.vsViewKindAny) = False) Then
@@ -190,13 +194,13 @@ Public Class CopyrightAddInDialog
                     'DELETE existing Copyright
                     epoint2_Point1.StartOfDocument()
                     epoint2_Point2 = CType(epoint2_Point1.CreateEditPoint, EditPoint2)
-                    epoint2_Point2.LineDown(cntX - 1)
-                    epoint2_Point2.EndOfLine()
+                    epoint2_Point2.LineDown(cntX + 1)
+                    epoint2_Point2.StartOfLine()
                     epoint2_Point1.Delete(epoint2_Point2)
                 End If
 
                 epoint2_Point1.StartOfDocument()
-                epoint2_Point1.Insert(DELIMITER & ControlChars.CrLf & txtCopyright.Text & ControlChars.CrLf & DELIMITER & ControlChars.CrLf & ControlChars.CrLf)
+                epoint2_Point1.Insert(DELIMITER & ControlChars.CrLf & _CopyrightText & ControlChars.CrLf & DELIMITER & ControlChars.CrLf & ControlChars.CrLf)
                 Item.Save("")
 
                 Try
