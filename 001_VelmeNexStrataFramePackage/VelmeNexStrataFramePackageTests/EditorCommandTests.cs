@@ -229,6 +229,15 @@ namespace VelmeNex.StrataFrame.Package.Tests
             Assert.DoesNotContain("Total", clipboard);
         }
 
+        [Fact]
+        public void PropertiesLeaveTheLineBelowAWholeLineSelection()
+        {
+            // Shift+Down from the start of line 2 ends the selection at the start of line 3.
+            _session.Edit("Sample/Pair.vb", "Public Class Pair\n    Private _Name As String\n    Private _Count As Integer\nEnd Class\n", "2,1", "3,1", () =>
+                PropertyGenerator.CreateProperties(_session.Dte), form => false);
+            Assert.Equal("Public Class Pair\nPrivate _Name As String\n    Private _Count As Integer\nEnd Class\n", _session.Read("Sample/Pair.vb").Replace("\r\n", "\n"));
+        }
+
         /// <summary>A SQLite store (through the data layer) holding Customers; returns its connection string.</summary>
         private string CustomerStore()
         {

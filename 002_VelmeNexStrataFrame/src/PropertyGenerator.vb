@@ -9,10 +9,10 @@ Public Class PropertyGenerator
     Private Shared Function CreatePrivateField(ByVal startPoint As EditPoint, ByVal endPoint As EditPoint) As PrivateField
         ' Group 1 must start with an underscore and is greedy, so it ends at the last " As "
         ' on the line. Group 2 stops at the first character outside letters, digits, dots,
-        ' parentheses and spaces. "Private _Items As New List(Of String)" gives "_Items" and
+        ' commas, parentheses and spaces. "Private _Items As New List(Of String)" gives "_Items" and
         ' "List(Of String)". An initializer leaves a trailing space, as in "Integer " from
         ' "_Count As Integer = 0".
-        Dim match As Match = Regex.Match(startPoint.GetText(endPoint), "Private (_.*)(?: As New | As )([A-Za-z0-9.( )]*).*")
+        Dim match As Match = Regex.Match(startPoint.GetText(endPoint), "Private (_.*)(?: As New | As )([A-Za-z0-9.(, )]*).*")
         If match.Success Then
             ' match.Value starts at "Private", so any indentation before it is not kept in
             ' PreviousValue.
@@ -67,23 +67,28 @@ Public Class PropertyGenerator
 
     ''' <summary>
     ''' The top line is always read, and every line up to and including the bottom line of the
-    ''' selection is read, even when the selection ends at that line's start.
+    ''' selection is read, except a lower bottom line that the selection only reaches at its start.
     ''' </summary>
     Private Shared Function GetSelectedPrivates(ByVal selection As TextSelection) As List(Of PrivateField)
         Dim startPoint As EditPoint = selection.TopPoint.CreateEditPoint()
         Dim endPoint As EditPoint = selection.TopPoint.CreateEditPoint()
         endPoint.EndOfLine()
+        Dim lastLine As Integer = selection.BottomPoint.Line
+        If selection.BottomPoint.AtStartOfLine AndAlso lastLine > selection.TopPoint.Line Then
+            lastLine -= 1
+        End If
         Dim fields As New List(Of PrivateField)
         Do
             Dim field As PrivateField = CreatePrivateField(startPoint, endPoint)
             If field IsNot Nothing Then
                 fields.Add(field)
             End If
+            If endPoint.AtEndOfDocument Then Exit Do
             startPoint.LineDown()
             startPoint.StartOfLine()
             endPoint.LineDown()
             endPoint.EndOfLine()
-        Loop Until startPoint.Line > selection.BottomPoint.Line
+        Loop Until startPoint.Line > lastLine
         ' Sorting by name gives the rewritten declarations and the properties the same
         ' alphabetical order.
         fields.Sort()
@@ -100,7 +105,7 @@ Public Class PropertyGenerator
             Return
         End If
         Dim selection As TextSelection = currentDocument.Selection
-        If selection Is Nothing Then
+        If selection Is Nothing OrElse selection.IsEmpty Then
             MsgBox("You must have some private variables selected to invoke this command.")
             Return
         End If

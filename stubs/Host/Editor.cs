@@ -275,6 +275,8 @@ namespace VelmeNex.StrataFrame.Host
         internal int Offset { get; set; }
         public int AbsoluteCharOffset { get { return Offset + 1; } }
         public int Line { get { return Parent.LineOf(Offset); } }
+        public bool AtStartOfLine { get { return Offset == Parent.LineStart(Line); } }
+        public bool AtEndOfDocument { get { return Offset == Parent.Text.Length; } }
         public EPt CreateEditPoint() { return new EPt(Parent, Offset); }
     }
 
@@ -355,6 +357,7 @@ namespace VelmeNex.StrataFrame.Host
         public TextDoc Parent { get; private set; }
         public VPt TopPoint { get { return new VPt(Parent, Math.Min(_anchor, _active)); } }
         public VPt BottomPoint { get { return new VPt(Parent, Math.Max(_anchor, _active)); } }
+        public bool IsEmpty { get { return _anchor == _active; } }
 
         public string Text
         {
