@@ -30,7 +30,10 @@ Public Class StrataFrameVersion
 
 
            'put all strataframe dll's first
-           Dim dlls() As String = System.IO.Directory.GetFiles(rootPath, "VelmeNex StrataFrame*.dll", SearchOption.TopDirectoryOnly)
+           Dim dlls() As String = New String() {}
+           If System.IO.Directory.Exists(rootPath) Then
+               dlls = System.IO.Directory.GetFiles(rootPath, "VelmeNex StrataFrame*.dll", SearchOption.TopDirectoryOnly)
+           End If
            ' Framework assemblies are listed before the optional tools, in the order GetFiles
            ' returns them.
            fileList.AddRange(dlls)
@@ -40,7 +43,9 @@ Public Class StrataFrameVersion
 		' skips only that tool, and the checks for the others still run.
 		Try
 			'include database DTK for people who still consider this part of StrataFrame
-               filePath = CStr(My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\MetaData", False).GetValue("InstallPath")) & "\DatabaseDTK.exe"
+               Using regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\MetaData", False)
+                   filePath = CStr(regKey.GetValue("InstallPath")) & "\DatabaseDTK.exe"
+               End Using
 			If File.Exists(filePath) Then
 				fileList.Add(filePath)
 			End If
@@ -50,7 +55,9 @@ Public Class StrataFrameVersion
 
            Try
                'include Security for people who still consider this part of StrataFrame
-               filePath = CStr(My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\Security", False).GetValue("InstallPath")) & "\SecurityMaintenance.exe"
+               Using regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\Security", False)
+                   filePath = CStr(regKey.GetValue("InstallPath")) & "\SecurityMaintenance.exe"
+               End Using
                If File.Exists(filePath) Then
                    fileList.Add(filePath)
                End If
@@ -60,7 +67,9 @@ Public Class StrataFrameVersion
 
            Try
                'include Messaging for people who still consider this part of StrataFrame
-               filePath = CStr(My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\Messaging", False).GetValue("InstallPath")) & "\SFMessaging.exe"
+               Using regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\Messaging", False)
+                   filePath = CStr(regKey.GetValue("InstallPath")) & "\SFMessaging.exe"
+               End Using
                If File.Exists(filePath) Then
                    fileList.Add(filePath)
                End If
