@@ -16,7 +16,7 @@ using WinForms = System.Windows.Forms;
 namespace VelmeNex.StrataFrame.Package.Tests
 {
     /// <summary>
-    /// The IDE session of the editor commands (J11-J14): the host over a sample VB solution, the
+    /// The IDE session of the editor commands: the host over a sample VB solution, the
     /// package sited once, every call on one UI thread, and the registry gates of the commands set
     /// while it runs. The package keeps the IDE it finds first in statics (one IDE a process), so
     /// the session points them at its own IDE and gives the previous ones back at the end.
@@ -123,7 +123,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
     {
     }
 
-    /// <summary>J11-J14 on files of the sample solution, through the package, the add-in, and the commands' own entries.</summary>
+    /// <summary>The editor commands on files of the sample solution, through the package, the add-in, and the commands' own entries.</summary>
     [Collection("Editor commands")]
     public class EditorCommandTests
     {

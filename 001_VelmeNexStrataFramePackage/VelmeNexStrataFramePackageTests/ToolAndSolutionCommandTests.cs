@@ -88,7 +88,7 @@ namespace VelmeNex.StrataFrame.Package.Tests
         }
     }
 
-    /// <summary>J2-J5 and J9 (the launched programs), J7 preferences, J8 toolbox, J15 copyright and J16 solution opened.</summary>
+    /// <summary>The launched programs, preferences, the toolbox, the copyright header and the opened solution.</summary>
     [Collection("Tools and solution")]
     public class ToolAndSolutionCommandTests : IClassFixture<ToolsSession>
     {

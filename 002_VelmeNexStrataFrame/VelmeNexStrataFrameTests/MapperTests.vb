@@ -3,7 +3,7 @@ Imports VelmeNex.StrataFrame.AddIns
 Imports VelmeNex.StrataFrame.Data
 
 ''' <summary>
-''' J1 Business Object Mapper, each step tried from behind the licence check on a sample solution
+''' The Business Object Mapper, each step tried from behind the licence check on a sample solution
 ''' and a store (MapperTry), with the windows driven by code on the IDE's UI thread.
 ''' </summary>
 <Collection(StoreTestSupport.StoreCollection)>
@@ -17,7 +17,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1a_OpenShowsProjectsAndBusinessObjectsWithTheirStates()
+    Public Sub OpenShowsProjectsAndBusinessObjectsWithTheirStates()
         Dim Pk As Integer = T.LinkProject()
         T.ConfigureItem(Pk, "CustomersBO")
         T.ConfigureItem(Pk, "RenamedBO")
@@ -35,7 +35,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1b_LinkAProjectThroughTheProjectPicker()
+    Public Sub LinkAProjectThroughTheProjectPicker()
         T.LinkProject()
         T.Sql("DELETE FROM DTEproject_computer_tie")
         T.Open()
@@ -52,7 +52,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1c_CreateEditAndDeleteAMapperProject()
+    Public Sub CreateEditAndDeleteAMapperProject()
         T.Open()
         T.SelectNode(Nothing)
         ' Create: the picker's Add opens the project dialog, and the new project is linked at once.
@@ -89,7 +89,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1d_ConfigureABusinessObjectFromAnOrphan()
+    Public Sub ConfigureABusinessObjectFromAnOrphan()
         Dim Orphan As Integer = T.ConfigureItem(T.LinkProject(), "RenamedBO")
         T.Open()
         T.SelectNode("OrdersBO")
@@ -107,7 +107,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1e_ChooseTheSourceTableFromTheMetaData()
+    Public Sub ChooseTheSourceTableFromTheMetaData()
         T.LinkProject()
         T.Open()
         T.SelectNode("CustomersBO")
@@ -130,7 +130,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1f_OverrideThePrimaryKey()
+    Public Sub OverrideThePrimaryKey()
         Dim Item As Integer = T.ConfigureItem(T.LinkProject(), "CustomersBO")
         T.Open()
         T.SelectNode("CustomersBO")
@@ -157,7 +157,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1g_CustomizeAFieldAndClearItAgain()
+    Public Sub CustomizeAFieldAndClearItAgain()
         Dim Item As Integer = T.ConfigureItem(T.LinkProject(), "CustomersBO")
         T.Sql("INSERT INTO DTEPreferences (pref_SolutionName) VALUES ('Sample')")
         T.Open()
@@ -200,7 +200,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1h_TheCustomizeWizardSetsTheCheckedFields()
+    Public Sub TheCustomizeWizardSetsTheCheckedFields()
         T.ConfigureItem(T.LinkProject(), "CustomersBO")
         T.Open()
         T.SelectNode("CustomersBO")
@@ -221,7 +221,7 @@ Public Class MapperTests
     End Sub
 
     <Fact>
-    Public Sub J1i_DeleteTheConfigurationOfABusinessObjectAndOfAProject()
+    Public Sub DeleteTheConfigurationOfABusinessObjectAndOfAProject()
         T.ConfigureItem(T.LinkProject(), "CustomersBO")
         T.Open()
         T.SelectNode("CustomersBO")
@@ -244,7 +244,7 @@ Public Class MapperTests
     End Function
 
     <Fact>
-    Public Sub J1j_FieldsFromTheMetaDataAndTheGeneratedPartialClasses()
+    Public Sub FieldsFromTheMetaDataAndTheGeneratedPartialClasses()
         Dim Item As Integer = T.ConfigureItem(T.LinkProject(), "CustomersBO")
         T.Sql("INSERT INTO DTEproject_item_exceptions (piex_pitem_pk, piex_fieldname, piex_serialized, piex_allownulls, piex_trimoption, piex_readonly, piex_nullvalue, piex_customcode, piex_securitykey, piex_datatype, piex_FieldDescription, piex_FieldPropertyName) " &
               "VALUES (" & Item & ", 'cust_name', 1, 2, 3, 0, '""(none)""', '', '', '', '', ''), (" & Item & ", 'cust_since', 0, 1, 0, 1, '', '', '', '', '', '')")

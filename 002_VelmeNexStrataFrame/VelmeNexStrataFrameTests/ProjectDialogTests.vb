@@ -2,7 +2,7 @@ Imports VelmeNex.StrataFrame.AddIns
 Imports VelmeNex.StrataFrame.Data
 
 ''' <summary>
-''' The mapper's project dialog (J1c) on a store: its bound controls edit the project and the
+''' The mapper's project dialog on a store: its bound controls edit the project and the
 ''' form's Save writes it.
 ''' </summary>
 <Collection(StoreTestSupport.StoreCollection)>
