@@ -172,7 +172,7 @@ Namespace AddIns
 
             Try
                 Dim mnu As Microsoft.VisualStudio.CommandBars.CommandBarPopup = Nothing
-                Dim mnuThemes As Microsoft.VisualStudio.CommandBars.CommandBarPopup = Nothing
+                Dim mnuPracticeStudio As Microsoft.VisualStudio.CommandBars.CommandBarPopup = Nothing
                 _DTE = CType(application, DTE2)
                 _AddIn = CType(addInInst, AddIn)
 
@@ -345,16 +345,16 @@ Namespace AddIns
 
                         ' Internal Developer commands to implement ICustomSerialize
                         If RegistryBasics.IsVelmeNexDeveloper() Then
-                            ' These commands go into mnuThemes with an extra "PracticeStudio"
+                            ' These commands go into mnuPracticeStudio with an extra "PracticeStudio"
                             ' argument, unlike the main menu items. Passing True here and at the
                             ' first NO_GUID call starts two groups of three.
-                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_COMMAND_NAME, CUSTOM_SERIALIZE_BUTTON_TEXT, CUSTOM_SERIALIZE_TOOLTIP, CUSTOM_SERIALIZE_ICON_FILENAME, True, mnuThemes, "PracticeStudio", Nothing)
-                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_OVERRIDABLE_COMMAND_NAME, CUSTOM_SERIALIZE_OVERRIDABLE_BUTTON_TEXT, CUSTOM_SERIALIZE_OVERRIDABLE_TOOLTIP, CUSTOM_SERIALIZE_OVERRIDABLE_ICON_FILENAME, False, mnuThemes, "PracticeStudio", Nothing)
-                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_OVERRIDE_COMMAND_NAME, CUSTOM_SERIALIZE_OVERRIDE_BUTTON_TEXT, CUSTOM_SERIALIZE_OVERRIDE_TOOLTIP, CUSTOM_SERIALIZE_OVERRIDE_ICON_FILENAME, False, mnuThemes, "PracticeStudio", Nothing)
+                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_COMMAND_NAME, CUSTOM_SERIALIZE_BUTTON_TEXT, CUSTOM_SERIALIZE_TOOLTIP, CUSTOM_SERIALIZE_ICON_FILENAME, True, mnuPracticeStudio, "PracticeStudio", Nothing)
+                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_OVERRIDABLE_COMMAND_NAME, CUSTOM_SERIALIZE_OVERRIDABLE_BUTTON_TEXT, CUSTOM_SERIALIZE_OVERRIDABLE_TOOLTIP, CUSTOM_SERIALIZE_OVERRIDABLE_ICON_FILENAME, False, mnuPracticeStudio, "PracticeStudio", Nothing)
+                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_OVERRIDE_COMMAND_NAME, CUSTOM_SERIALIZE_OVERRIDE_BUTTON_TEXT, CUSTOM_SERIALIZE_OVERRIDE_TOOLTIP, CUSTOM_SERIALIZE_OVERRIDE_ICON_FILENAME, False, mnuPracticeStudio, "PracticeStudio", Nothing)
 
-                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_NO_GUID_COMMAND_NAME, CUSTOM_SERIALIZE_NO_GUID_BUTTON_TEXT, CUSTOM_SERIALIZE_NO_GUID_TOOLTIP, CUSTOM_SERIALIZE_NO_GUID_ICON_FILENAME, True, mnuThemes, "PracticeStudio", Nothing)
-                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_COMMAND_NAME, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_BUTTON_TEXT, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_TOOLTIP, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_ICON_FILENAME, False, mnuThemes, "PracticeStudio", Nothing)
-                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_COMMAND_NAME, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_BUTTON_TEXT, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_TOOLTIP, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_ICON_FILENAME, False, mnuThemes, "PracticeStudio", Nothing)
+                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_NO_GUID_COMMAND_NAME, CUSTOM_SERIALIZE_NO_GUID_BUTTON_TEXT, CUSTOM_SERIALIZE_NO_GUID_TOOLTIP, CUSTOM_SERIALIZE_NO_GUID_ICON_FILENAME, True, mnuPracticeStudio, "PracticeStudio", Nothing)
+                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_COMMAND_NAME, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_BUTTON_TEXT, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_TOOLTIP, CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_ICON_FILENAME, False, mnuPracticeStudio, "PracticeStudio", Nothing)
+                            EnsureMenuCommands(_DTE, _AddIn, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_COMMAND_NAME, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_BUTTON_TEXT, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_TOOLTIP, CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_ICON_FILENAME, False, mnuPracticeStudio, "PracticeStudio", Nothing)
                         End If
 
                         ' Application Theme
