@@ -343,7 +343,7 @@ Namespace AddIns
 
                         End If
 
-                        ' Internal Developer commands to implement ICustomSerialize
+                        ' Internal Developer commands to implement ICustomSerializable
                         If RegistryBasics.IsVelmeNexDeveloper() Then
                             ' These commands go into mnuPracticeStudio with an extra "PracticeStudio"
                             ' argument, unlike the main menu items. Passing True here and at the
