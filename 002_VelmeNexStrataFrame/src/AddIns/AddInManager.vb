@@ -535,9 +535,9 @@ Namespace AddIns
                         If _DTE.Solution.Projects.Count < 1 Then
                             ' The button's own Enabled flag is what greys the item out. The status
                             ' handed back to the host is Enabled and Supported either way.
-                            DirectCast(CommandBarButtons(PCB_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = False
+                            CommandBarButtons(PCB_COMMAND_NAME).Enabled = False
                         Else
-                            DirectCast(CommandBarButtons(PCB_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = True
+                            CommandBarButtons(PCB_COMMAND_NAME).Enabled = True
                         End If
 
                         ' Supported is 1 and Enabled is 2, so the sum 3 carries both flags. Adding
@@ -565,24 +565,24 @@ Namespace AddIns
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_COMMAND_NAME) Then
                         ' These six commands are enabled only while a document is active. The
                         ' status returned is still Enabled.
-                        DirectCast(CommandBarButtons(CUSTOM_SERIALIZE_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = _DTE.ActiveDocument IsNot Nothing
+                        CommandBarButtons(CUSTOM_SERIALIZE_COMMAND_NAME).Enabled = _DTE.ActiveDocument IsNot Nothing
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_OVERRIDABLE_COMMAND_NAME) Then
-                        DirectCast(CommandBarButtons(CUSTOM_SERIALIZE_OVERRIDABLE_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = _DTE.ActiveDocument IsNot Nothing
+                        CommandBarButtons(CUSTOM_SERIALIZE_OVERRIDABLE_COMMAND_NAME).Enabled = _DTE.ActiveDocument IsNot Nothing
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_OVERRIDE_COMMAND_NAME) Then
-                        DirectCast(CommandBarButtons(CUSTOM_SERIALIZE_OVERRIDE_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = _DTE.ActiveDocument IsNot Nothing
+                        CommandBarButtons(CUSTOM_SERIALIZE_OVERRIDE_COMMAND_NAME).Enabled = _DTE.ActiveDocument IsNot Nothing
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
 
 
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_NO_GUID_COMMAND_NAME) Then
-                        DirectCast(CommandBarButtons(CUSTOM_SERIALIZE_NO_GUID_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = _DTE.ActiveDocument IsNot Nothing
+                        CommandBarButtons(CUSTOM_SERIALIZE_NO_GUID_COMMAND_NAME).Enabled = _DTE.ActiveDocument IsNot Nothing
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_COMMAND_NAME) Then
-                        DirectCast(CommandBarButtons(CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = _DTE.ActiveDocument IsNot Nothing
+                        CommandBarButtons(CUSTOM_SERIALIZE_NO_GUID_OVERRIDABLE_COMMAND_NAME).Enabled = _DTE.ActiveDocument IsNot Nothing
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
                     ElseIf commandName.Equals(CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_COMMAND_NAME) Then
-                        DirectCast(CommandBarButtons(CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = _DTE.ActiveDocument IsNot Nothing
+                        CommandBarButtons(CUSTOM_SERIALIZE_NO_GUID_OVERRIDE_COMMAND_NAME).Enabled = _DTE.ActiveDocument IsNot Nothing
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
 
                     ElseIf commandName.Equals(SA_COMMAND_NAME) Then
@@ -600,9 +600,9 @@ Namespace AddIns
                     ElseIf commandName.Equals(PREF_COMMAND_NAME) Then
                         ' this requires a solution load
                         If _DTE.Solution.Projects.Count < 1 Then
-                            DirectCast(CommandBarButtons(PREF_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = False
+                            CommandBarButtons(PREF_COMMAND_NAME).Enabled = False
                         Else
-                            DirectCast(CommandBarButtons(PREF_COMMAND_NAME), Microsoft.VisualStudio.CommandBars.CommandBarButton).Enabled = True
+                            CommandBarButtons(PREF_COMMAND_NAME).Enabled = True
                         End If
 
                         status = CType(vsCommandStatus.vsCommandStatusEnabled + vsCommandStatus.vsCommandStatusSupported, vsCommandStatus)
