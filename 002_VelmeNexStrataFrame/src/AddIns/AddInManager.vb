@@ -802,7 +802,6 @@ Namespace AddIns
         ''' <returns>created process</returns>
         ''' <remarks></remarks>
         Private Function LaunchExe(ByVal exePath As String) As System.Diagnostics.Process
-            Dim proc As System.Diagnostics.Process
             Dim psi As System.Diagnostics.ProcessStartInfo
 
             ' The working directory is the exe's own folder, so relative paths used by the tool
@@ -810,8 +809,7 @@ Namespace AddIns
             ' Exec reports it through its message box.
             psi = New System.Diagnostics.ProcessStartInfo With {.FileName = exePath, _
                                                             .WorkingDirectory = IO.Path.GetDirectoryName(exePath)}
-            proc = System.Diagnostics.Process.Start(psi)
-            Return proc
+            Return System.Diagnostics.Process.Start(psi)
         End Function
 
         ''' <summary>Sets the ConnectionManager data sources</summary>
