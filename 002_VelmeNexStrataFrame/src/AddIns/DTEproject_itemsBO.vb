@@ -1785,7 +1785,7 @@ Public Class DTEproject_itemsBO
   ''' FileSettings must not be Nothing, because EndsWith is called on it before any other check.
   ''' </summary>
   Private Sub ValidateFileSettings(ByVal FileSettings As String)
-    Dim AsterikCount As Integer = 0
+    Dim AsteriskCount As Integer = 0
 
     ' "Customer.*" passes all three checks, "*.*" fails the single-asterisk rule and ".*" fails
     ' the length rule. Once this rule and the next one pass, the only asterisk is the final
@@ -1795,12 +1795,12 @@ Public Class DTEproject_itemsBO
     End If
 
     For Each c As Char In FileSettings
-      If c = CType("*", Char) Then
-        AsterikCount += 1
+      If c = "*"c Then
+        AsteriskCount += 1
       End If
     Next
 
-    If AsterikCount > 1 Then
+    If AsteriskCount > 1 Then
       AddBrokenRule(DTEproject_itemsBOFieldNames.pitem_filename, "Only one asterik [*] is allowed in the file name.")
     End If
 
