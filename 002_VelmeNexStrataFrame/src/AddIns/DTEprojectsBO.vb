@@ -124,7 +124,7 @@ Partial Public Class DTEprojectsBO
     Private Sub DTEprojectsBO_SetDefaultValues() Handles MyBase.SetDefaultValues
 
         proj_bodefaultschema = "dbo"
-        proj_structuretypedefault = 1
+        proj_structuretypedefault = BusinessObjectMapperStructureType.DatabaseDeploymentToolkit
 
     End Sub
 
