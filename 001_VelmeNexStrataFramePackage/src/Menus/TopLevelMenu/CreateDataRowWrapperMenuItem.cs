@@ -13,7 +13,7 @@ namespace VelmeNex.StrataFrame.Package.Menus.TopLevelMenu
 		{
 			get
 			{
-				return 513;
+				return CommandIDs.CreateDataRowWrapperCmdId;
 			}
 		}
 

@@ -14,7 +14,7 @@ namespace VelmeNex.StrataFrame.Package.Menus.TopLevelMenu
 		{
 			get
 			{
-				return 514;
+				return CommandIDs.CreatePropertiesCmdId;
 			}
 		}
 

@@ -18,7 +18,7 @@ namespace VelmeNex.StrataFrame.Package.Menus.TopLevelMenu
 			{
 				// Must match the command ID in the menu resource table, and must be unique within
 				// the top-level menu command set.
-				return 768;
+				return CommandIDs.PSSerializeCmdId;
 			}
 		}
 

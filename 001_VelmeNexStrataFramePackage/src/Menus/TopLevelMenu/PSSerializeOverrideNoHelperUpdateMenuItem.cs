@@ -17,7 +17,7 @@ namespace VelmeNex.StrataFrame.Package.Menus.TopLevelMenu
 			{
 				// Must match this variant's command ID in the menu resource table, and differ from
 				// the other PSSerialize IDs.
-				return 773;
+				return CommandIDs.PSSerializeOverrideNoHelperUpdateCmdId;
 			}
 		}
 
