@@ -3222,11 +3222,10 @@ Namespace Business.Builders
 
             For Each loField In _Fields
                 If loField.IsPrimaryKey Then
-                    ' Chr(34) is the double quote. Each key field appears as a C# string literal
-                    ' followed by ", ".
-                    lcReturn.Append(Chr(34))
+                    ' Each key field appears as a C# string literal followed by ", ".
+                    lcReturn.Append(ControlChars.Quote)
                     lcReturn.Append(loField.Name)
-                    lcReturn.Append(Chr(34))
+                    lcReturn.Append(ControlChars.Quote)
                     lcReturn.Append(", ")
                     llItemsFound = True
                 End If
