@@ -64,8 +64,8 @@ Public Class CopyrightAddInDialog
         _ProgressMax = 1
 
         'loop thru the projects
-        For cntProject = 1 To CType(_DTE.Solution, EnvDTE.Solution).Projects.Count
-            prjProject = CType(_DTE.Solution, EnvDTE.Solution).Projects.Item(cntProject)
+        For cntProject = 1 To _DTE.Solution.Projects.Count
+            prjProject = _DTE.Solution.Projects.Item(cntProject)
 
             'loop through each project item
             For cntProjectItem = 1 To prjProject.ProjectItems.Count
@@ -103,8 +103,8 @@ Public Class CopyrightAddInDialog
         Dim prjItem As ProjectItem
 
         'loop thru the projects
-        For cntProject = 1 To CType(_DTE.Solution, EnvDTE.Solution).Projects.Count
-            prjProject = CType(_DTE.Solution, EnvDTE.Solution).Projects.Item(cntProject)
+        For cntProject = 1 To _DTE.Solution.Projects.Count
+            prjProject = _DTE.Solution.Projects.Item(cntProject)
 
             'loop through each project item
             For cntProjectItem = 1 To prjProject.ProjectItems.Count
