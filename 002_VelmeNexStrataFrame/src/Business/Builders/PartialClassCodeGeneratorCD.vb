@@ -396,7 +396,7 @@ Namespace Business.Builders
                     PropDecl.Name = OverrideField.TableSchema.ToString
             End Select
 
-            PropDecl.GetStatements.Add(CType(ReturnStatement, System.CodeDom.CodeStatement))
+            PropDecl.GetStatements.Add(ReturnStatement)
             PropDecl.HasSet = False
 
             Return WriteText(PropDecl)
@@ -473,7 +473,7 @@ Namespace Business.Builders
             NamesDeclaration.CustomAttributes.Add(BrowsableAttributeDeclaration)
 
             ReturnStatement = New System.CodeDom.CodeMethodReturnStatement(New System.CodeDom.CodePrimitiveExpression(Attributes.ToString))
-            NamesDeclaration.GetStatements.Add(CType(ReturnStatement, System.CodeDom.CodeStatement))
+            NamesDeclaration.GetStatements.Add(ReturnStatement)
 
             Return WriteText(NamesDeclaration)
         End Function
@@ -503,7 +503,7 @@ Namespace Business.Builders
             SchemaExpression = New CodeArrayCreateExpression(GetType(DataColumn), CType(ColumnExpressions.ToArray, CodeExpression()))
 
             ReturnStatement = New CodeMethodReturnStatement(SchemaExpression)
-            CreateSchemaDeclaration.Statements.Add(CType(ReturnStatement, CodeStatement))
+            CreateSchemaDeclaration.Statements.Add(ReturnStatement)
 
             Return WriteText(CreateSchemaDeclaration)
         End Function
@@ -542,7 +542,7 @@ Namespace Business.Builders
             ' This name must match the enum name built in BuildFieldNamesEnum. The provider checks
             ' nothing, so a mismatch only shows up when the generated code is compiled.
             ReturnStatement = New CodeMethodReturnStatement(New CodeTypeOfExpression(_ClassName & "FieldNames"))
-            GetEnumTypeDeclaration.Statements.Add(CType(ReturnStatement, CodeStatement))
+            GetEnumTypeDeclaration.Statements.Add(ReturnStatement)
             GetEnumTypeDeclaration.Attributes = (MemberAttributes.Public Or MemberAttributes.Override)
 
             Return WriteText(GetEnumTypeDeclaration)
