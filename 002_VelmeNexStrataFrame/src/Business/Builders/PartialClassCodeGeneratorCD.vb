@@ -70,13 +70,13 @@ Namespace Business.Builders
             Return ""
         End Function
 
-        Private Function WriteText(ByVal Type As CodeTypeMember) As String
-            Dim PropertyBuilder As New IO.StringWriter
-            _Provider.GenerateCodeFromMember(Type, PropertyBuilder, CreateGeneratorOptions)
+        Private Function WriteText(ByVal Member As CodeTypeMember) As String
+            Dim MemberBuilder As New IO.StringWriter
+            _Provider.GenerateCodeFromMember(Member, MemberBuilder, CreateGeneratorOptions)
 
             ' Every overload indents with the Property construct type, whatever kind of member or
             ' namespace is being written.
-            Return AddIndentions(PropertyBuilder.ToString, PartialClassCodeGenerator.CodeConstructType.Property)
+            Return AddIndentions(MemberBuilder.ToString, PartialClassCodeGenerator.CodeConstructType.Property)
         End Function
 
         Private Function WriteText(ByVal Types() As CodeTypeMember) As String
@@ -90,10 +90,10 @@ Namespace Business.Builders
         End Function
 
         Private Function WriteText(ByVal Nspace As CodeNamespace) As String
-            Dim PropertyBuilder As New IO.StringWriter
-            _Provider.GenerateCodeFromNamespace(Nspace, PropertyBuilder, CreateGeneratorOptions)
+            Dim NamespaceBuilder As New IO.StringWriter
+            _Provider.GenerateCodeFromNamespace(Nspace, NamespaceBuilder, CreateGeneratorOptions)
 
-            Return AddIndentions(PropertyBuilder.ToString, PartialClassCodeGenerator.CodeConstructType.Property)
+            Return AddIndentions(NamespaceBuilder.ToString, PartialClassCodeGenerator.CodeConstructType.Property)
         End Function
 
 #Region " Support Procedures "
@@ -643,9 +643,7 @@ Namespace Business.Builders
             ClassDeclaration.IsPartial = True
             ClassDeclaration.BaseTypes.Add(New CodeTypeReference(GetType(BusinessLayer)))
 
-            Dim AllLines As String = WriteText(ClassDeclaration)
-
-            Dim Reader As New IO.StringReader(AllLines)
+            Dim Reader As New IO.StringReader(WriteText(ClassDeclaration))
             ' The first three lines of the generated empty class are returned as the class header.
             ' This depends on the provider's layout under CreateGeneratorOptions, so a different
             ' BracingStyle or IndentString changes what these lines contain.
@@ -672,9 +670,7 @@ Namespace Business.Builders
             Dim NamespaceDeclaration As New CodeNamespace
             NamespaceDeclaration.Name = _NamespaceName
 
-            Dim AllLines As String = WriteText(NamespaceDeclaration)
-
-            Dim Reader As New IO.StringReader(AllLines)
+            Dim Reader As New IO.StringReader(WriteText(NamespaceDeclaration))
             ' The first two lines of an empty namespace are used as its opening text. This relies
             ' on the same layout as BuildClassStart.
             Return Reader.ReadLine & vbCrLf & Reader.ReadLine & vbCrLf
