@@ -449,18 +449,18 @@ Namespace Business.Builders
             Dim NamesDeclaration As New System.CodeDom.CodeMemberProperty
             Dim ReturnStatement As System.CodeDom.CodeMethodReturnStatement
             Dim BrowsableAttributeDeclaration As System.CodeDom.CodeAttributeDeclaration
-            Dim Attributes As New StringBuilder(256)
+            Dim FieldNameList As New StringBuilder(256)
 
             For Each Field As PartialClassBuilderFieldInfo In Fields
-                Attributes.Append("[")
-                Attributes.Append(Field.Name)
-                Attributes.Append("]")
-                Attributes.Append(",")
+                FieldNameList.Append("[")
+                FieldNameList.Append(Field.Name)
+                FieldNameList.Append("]")
+                FieldNameList.Append(",")
             Next
             ' Setting Length here drops the trailing comma. For fields A and B this gives
             ' "[A],[B]". Fields must hold at least one entry, because with none this sets Length
             ' to -1 and throws.
-            Attributes.Length = Attributes.Length - 1
+            FieldNameList.Length = FieldNameList.Length - 1
 
             NamesDeclaration.Name = "AllFieldNames"
             NamesDeclaration.Type = New System.CodeDom.CodeTypeReference(GetType(System.String))
@@ -472,7 +472,7 @@ Namespace Business.Builders
             BrowsableAttributeDeclaration.Arguments.Add(New System.CodeDom.CodeAttributeArgument(New System.CodeDom.CodePrimitiveExpression(False)))
             NamesDeclaration.CustomAttributes.Add(BrowsableAttributeDeclaration)
 
-            ReturnStatement = New System.CodeDom.CodeMethodReturnStatement(New System.CodeDom.CodePrimitiveExpression(Attributes.ToString))
+            ReturnStatement = New System.CodeDom.CodeMethodReturnStatement(New System.CodeDom.CodePrimitiveExpression(FieldNameList.ToString))
             NamesDeclaration.GetStatements.Add(ReturnStatement)
 
             Return WriteText(NamesDeclaration)
