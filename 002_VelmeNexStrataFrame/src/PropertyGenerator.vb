@@ -110,12 +110,10 @@ Public Class PropertyGenerator
             Return
         End If
         Dim fields As List(Of PrivateField) = GetSelectedPrivates(selection)
-        Dim fieldText As String = CreateNewPrivateDeclarations(fields)
         ' This replaces the whole selection, so lines that did not match are dropped from the
         ' document.
-        selection.Text = fieldText
-        Dim propertyText As String = CreateNewPropertyDeclarations(fields)
-        Clipboard.SetText(propertyText)
+        selection.Text = CreateNewPrivateDeclarations(fields)
+        Clipboard.SetText(CreateNewPropertyDeclarations(fields))
         MsgBox("Properties have been copied to the clipboard.")
     End Sub
 
