@@ -35,7 +35,7 @@ Partial Public Class PartialClassBuilderDialog
 #End Region
 
 #Region " Renamed "
-    Private Sub MiscFilesEvents_ItemRenamded(ByVal ProjectItem As EnvDTE.ProjectItem, ByVal OldName As String)
+    Private Sub MiscFilesEvents_ItemRenamed(ByVal ProjectItem As EnvDTE.ProjectItem, ByVal OldName As String)
         Try
             InitForm()
 
@@ -572,7 +572,7 @@ Partial Public Class PartialClassBuilderDialog
             RemoveHandler Me._DTE.Events.SolutionItemsEvents.ItemRenamed, AddressOf Me.SolutionItemEvents_ItemRenamed
             RemoveHandler Me._DTE.Events.MiscFilesEvents.ItemAdded, AddressOf Me.MiscFilesEvents_ItemAdded
             RemoveHandler Me._DTE.Events.MiscFilesEvents.ItemRemoved, AddressOf Me.MiscFilesEvents_ItemRemoved
-            RemoveHandler Me._DTE.Events.MiscFilesEvents.ItemRenamed, AddressOf Me.MiscFilesEvents_ItemRenamded
+            RemoveHandler Me._DTE.Events.MiscFilesEvents.ItemRenamed, AddressOf Me.MiscFilesEvents_ItemRenamed
 
         Catch ex As System.Exception
             Me.ShowErrorDialog(ex)

@@ -266,7 +266,7 @@ Partial Public Class PartialClassBuilderDialog
 
          AddHandler Me._DTE.Events.MiscFilesEvents.ItemAdded, AddressOf MiscFilesEvents_ItemAdded
          AddHandler Me._DTE.Events.MiscFilesEvents.ItemRemoved, AddressOf MiscFilesEvents_ItemRemoved
-         AddHandler Me._DTE.Events.MiscFilesEvents.ItemRenamed, AddressOf MiscFilesEvents_ItemRenamded
+         AddHandler Me._DTE.Events.MiscFilesEvents.ItemRenamed, AddressOf MiscFilesEvents_ItemRenamed
       Catch ex As Exception
          Me.ShowErrorDialog(ex)
       End Try
