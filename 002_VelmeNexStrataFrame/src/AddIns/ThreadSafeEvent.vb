@@ -41,18 +41,18 @@ Namespace AddIns
                 Dim Signature As String = GetSignature(Code)
                 Dim Parameters As String = ParseParameters(Signature)
 
-                Dim SnycObject As String
+                Dim SyncObject As String
                 ' Yes, which is captioned "Me", selects Me; any other answer selects _SyncObject.
                 ' The generated code references _SyncObject but does not declare it, so the target
                 ' class must.
                 Dim result As VelmeNex.StrataFrame.Messaging.MessageFunctionType = VelmeNex.StrataFrame.Messaging.MessageForm.ShowMessage(CreateQuestionItem())
                 If result = StrataFrame.Messaging.MessageFunctionType.Yes Then
-                    SnycObject = "Me"
+                    SyncObject = "Me"
                 Else
-                    SnycObject = "_SyncObject"
+                    SyncObject = "_SyncObject"
                 End If
 
-                Results = GenerateCode(Code, EventName, Signature, Parameters, SnycObject)
+                Results = GenerateCode(Code, EventName, Signature, Parameters, SyncObject)
             Else
                 MsgBox("The selected code does not appear to be a valid event")
             End If
@@ -66,7 +66,7 @@ Namespace AddIns
         ''' and Raise_Changed, and they pass "a".
         ''' </summary>
         Private Shared Function GenerateCode(ByVal EventDeclaration As String, ByVal EventName As String, ByVal Signature As String, ByVal Parameters As String, ByVal SyncObject As String) As String
-            Dim _Results As New Text.StringBuilder(CInt(2048))
+            Dim _Results As New Text.StringBuilder(2048)
             'Add the event as it appeared in the selecetd code.
             _Results.AppendLine(EventDeclaration)
             _Results.Append(vbNewLine)
@@ -152,34 +152,30 @@ Namespace AddIns
         End Function
 
         Private Shared Function GetEventName(ByVal Code As String) As String
-            Dim Name As String
             Dim Lines() As String
             ' Splitting on "(" as well turns the token "Changed(ByVal" into "Changed" at index 2.
             Lines = Code.Split(New Char() {" "c, "("c}, StringSplitOptions.RemoveEmptyEntries)
-            Name = Lines(2)
-            Return Name
+            Return Lines(2)
         End Function
 
         Private Shared Function GetSignature(ByVal Code As String) As String
-            Dim Signature As String = String.Empty
             ' Takes the text from the first "(" through the last ")". Adding 1 to the length keeps
             ' both parentheses.
-            Signature = Code.Substring(Code.IndexOf("("c), (Code.LastIndexOf(")"c) - Code.IndexOf("("c)) + 1)
-            Return Signature
+            Return Code.Substring(Code.IndexOf("("c), (Code.LastIndexOf(")"c) - Code.IndexOf("("c)) + 1)
         End Function
 
         Private Shared Function ParseParameters(ByVal Signature As String) As String
             Dim paramIDs As New List(Of String)()
-            Dim Brake As Integer
+            Dim Index As Integer
             Dim SigLines() As String
 
-            Dim sb As New Text.StringBuilder(CInt(500))
+            Dim sb As New Text.StringBuilder(500)
             SigLines = Signature.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-            For Brake = 0 To SigLines.Length - 1
+            For Index = 0 To SigLines.Length - 1
                 ' The name is the token before each "As". The first name carries the "(", which is
                 ' trimmed. "(ByVal a As Integer, ByVal b As String)" gives "a, b".
-                If SigLines(Brake).Equals("As") Then
-                    paramIDs.Add(SigLines(Brake - 1).TrimStart("("c))
+                If SigLines(Index).Equals("As") Then
+                    paramIDs.Add(SigLines(Index - 1).TrimStart("("c))
                 End If
             Next
 
