@@ -130,14 +130,14 @@ Public Class PartialClassBuilderCustomizeWizard
         Dim fInfo As PartialClassBuilderFieldInfo
         ' One business object is reused for every business object node. It is refilled per node
         ' and saved once per node.
-        Dim ex As New DTEproject_item_exceptionsBO
+        Dim itemExceptions As New DTEproject_item_exceptionsBO
 
         For Each projNode In Me.tvItems.Nodes
             For Each bNode In projNode.Nodes
                 Dim pk As Integer = DirectCast(bNode.Tag, NodeInfo).NodePK
 
                 'get all the existing exception records for this business object
-                ex.GetExceptionsForProjectItem(pk)
+                itemExceptions.GetExceptionsForProjectItem(pk)
 
                 For Each fNode In bNode.Nodes
                     If fNode.StateImageIndex = 1 Then
@@ -145,8 +145,8 @@ Public Class PartialClassBuilderCustomizeWizard
                         ' Clear All takes precedence: the field's exception row is deleted and no
                         ' other option is written, including the security key.
                         If Me.chkClearAll.Checked Then
-                            If ex.Seek("piex_fieldname='" & fInfo.Name & "'") Then
-                                ex.DeleteCurrentRow()
+                            If itemExceptions.Seek("piex_fieldname='" & fInfo.Name & "'") Then
+                                itemExceptions.DeleteCurrentRow()
                             End If
                         Else
                             ' A row is only found or created when at least one option is ticked.
@@ -158,34 +158,34 @@ Public Class PartialClassBuilderCustomizeWizard
                                     Me.chkSetSerialized.Checked OrElse _
                                     Me.chkSecurityKey.Checked OrElse _
                                     Me.chkSetTrimOption.Checked Then
-                                If Not ex.Seek("piex_fieldname='" & fInfo.Name & "'") Then
-                                    ex.NewRow()
-                                    ex.piex_pitem_pk = pk
-                                    ex.piex_fieldname = fInfo.Name
+                                If Not itemExceptions.Seek("piex_fieldname='" & fInfo.Name & "'") Then
+                                    itemExceptions.NewRow()
+                                    itemExceptions.piex_pitem_pk = pk
+                                    itemExceptions.piex_fieldname = fInfo.Name
                                 End If
                             End If
 
                             'set the appropriate value on the exception table
-                            If Me.chkSetAllowDeletedRows.Checked Then ex.piex_allowdeleted = Me.chkAllowDeletedRows.Checked
-                            If Me.chkSetCustomDataType.Checked Then ex.piex_datatype = Me.txtCustomDataType.Text
+                            If Me.chkSetAllowDeletedRows.Checked Then itemExceptions.piex_allowdeleted = Me.chkAllowDeletedRows.Checked
+                            If Me.chkSetCustomDataType.Checked Then itemExceptions.piex_datatype = Me.txtCustomDataType.Text
                             If Me.chkSetNullValues.Checked Then
                                 ' Stores the selected option's integer value, not its display
                                 ' text.
-                                ex.piex_allownulls = CInt(Me.cboNullValueOption.SelectedValue)
-                                ex.piex_nullvalue = Me.txtNullReplacementValue.Text
+                                itemExceptions.piex_allownulls = CInt(Me.cboNullValueOption.SelectedValue)
+                                itemExceptions.piex_nullvalue = Me.txtNullReplacementValue.Text
                             End If
-                            If Me.chkSetReadOnly.Checked Then ex.piex_readonly = Me.chkReadOnly.Checked
-                            If Me.chkSetSerialized.Checked Then ex.piex_serialized = Me.chkSerialized.Checked
-                            If Me.chkSetTrimOption.Checked Then ex.piex_trimoption = CInt(Me.cboTrimOption.SelectedValue)
+                            If Me.chkSetReadOnly.Checked Then itemExceptions.piex_readonly = Me.chkReadOnly.Checked
+                            If Me.chkSetSerialized.Checked Then itemExceptions.piex_serialized = Me.chkSerialized.Checked
+                            If Me.chkSetTrimOption.Checked Then itemExceptions.piex_trimoption = CInt(Me.cboTrimOption.SelectedValue)
                             If Me.chkSecurityKey.Checked Then
-                                ex.piex_securitykey = Me.txtSecurityKey.Text
+                                itemExceptions.piex_securitykey = Me.txtSecurityKey.Text
                             End If
                         End If
                     End If
                 Next
                 ' Saves all changes for this business object's fields together, before the
                 ' exceptions for the next one are loaded.
-                ex.Save()
+                itemExceptions.Save()
             Next
         Next
 
@@ -428,26 +428,26 @@ Public Class PartialClassBuilderCustomizeWizard
 
         Dim fInfo As PartialClassBuilderFieldInfo
         ' True when this field matched the group, so its ancestors need recalculating.
-        Dim Expand As Boolean = False
+        Dim Matched As Boolean = False
 
         ' Suspends redrawing so a project-wide change repaints once instead of once per field.
         Me.tvItems.BeginUpdate()
 
         For Each tNode As TreeNode In GetNodesToMultiChange()
-            Expand = False
+            Matched = False
             fInfo = DirectCast(tNode.Tag, NodeInfo).FieldInfo
             Select Case CType(Me.cboFieldGroup.SelectedValue, FieldGroups)
 
                 Case FieldGroups.AllFields
 
                     tNode.StateImageIndex = State
-                    Expand = True
+                    Matched = True
 
                 Case FieldGroups.CustomCodeFields
 
                     If fInfo.IsCustomCode Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.IntegerFields
@@ -459,63 +459,63 @@ Public Class PartialClassBuilderCustomizeWizard
                         fInfo.DotNetDataType.Equals("System.Int64") OrElse _
                         fInfo.DotNetDataType.Equals("System.Byte") Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.StringFields
 
                     If fInfo.DotNetDataType.Equals("System.String") Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.PrimaryKeys
 
                     If fInfo.IsPrimaryKey Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.DatetimeFields
 
                     If fInfo.DbType = DbType.Date OrElse fInfo.DbType = DbType.DateTime OrElse fInfo.DbType = DbType.Time Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.VarcharOrNvarcharFields
 
                     If fInfo.DbType = DbType.AnsiString OrElse fInfo.DbType = DbType.String Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.CharOrNcharFields
 
                     If fInfo.DbType = DbType.AnsiStringFixedLength OrElse fInfo.DbType = DbType.StringFixedLength Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.BooleanFields
 
                     If fInfo.DotNetDataType.Equals("System.Boolean") Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.DecimalFields
 
                     If fInfo.DotNetDataType.Equals("System.Decimal") Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.DoubleFields
 
                     If fInfo.DotNetDataType.Equals("System.Double") Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.GUIDFields
@@ -523,18 +523,18 @@ Public Class PartialClassBuilderCustomizeWizard
                     ' This is the only group whose type name is compared without regard to case.
                     If fInfo.DotNetDataType.Equals("System.Guid", StringComparison.OrdinalIgnoreCase) Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
                 Case FieldGroups.SingleFields
 
                     If fInfo.DotNetDataType.Equals("System.Single") Then
                         tNode.StateImageIndex = State
-                        Expand = True
+                        Matched = True
                     End If
 
             End Select
-            If Expand Then
+            If Matched Then
                 SetParentState(tNode)
             End If
         Next
