@@ -1,4 +1,4 @@
-Imports System.Data.oleDb
+Imports System.Data.OleDb
 Imports VelmeNex.StrataFrame.Messaging
 
 Namespace AddIns
@@ -25,7 +25,7 @@ Public Class PartialClassBuilderOleDbDialog
     End Enum
 
     Private _ConnectionString As String = String.Empty
-    Private _Connection As oleDb.OleDbConnection
+    Private _Connection As OleDb.OleDbConnection
     Private _SelectedNodeInfo As NodeInfo
 
     ''' <summary>
@@ -68,15 +68,15 @@ Public Class PartialClassBuilderOleDbDialog
         ' Tries to create an OleDB connection by using OleDb connections
         ' and access the schema through generic mechanisms
 
-        Dim nodDatabase As TreeNode = New TreeNode
-        nodDatabase.Text = "SQL Server"
-        nodDatabase.ImageKey = "server.png"
-        nodDatabase.SelectedImageKey = "server.png"
-        nodDatabase.Expand()
+        Dim nodServer As TreeNode = New TreeNode
+        nodServer.Text = "SQL Server"
+        nodServer.ImageKey = "server.png"
+        nodServer.SelectedImageKey = "server.png"
+        nodServer.Expand()
 
         Dim ndiNode As NodeInfo = New NodeInfo
         ndiNode.NodeType = NodeType.Server
-        nodDatabase.Tag = ndiNode
+        nodServer.Tag = ndiNode
 
         Try
 
@@ -91,12 +91,12 @@ Public Class PartialClassBuilderOleDbDialog
         ' BuildDatabaseNode reads the schema through _Connection, so it must run after Open and
         ' before Close.
         Try
-            nodDatabase.Nodes.Add(BuildDatabaseNode)
+            nodServer.Nodes.Add(BuildDatabaseNode)
         Finally
             _Connection.Close()
         End Try
 
-        tvTables.Nodes.Add(nodDatabase)
+        tvTables.Nodes.Add(nodServer)
 
 
     End Sub
