@@ -611,7 +611,7 @@ Namespace AddIns
             Try
                 Dim PCBoMain As PartialClassBuilderBODialog = Nothing
                 Dim PCBoPick As PartialClassBuilderBOPicker = Nothing
-                Dim OrphanEntries As New List(Of String)
+                Dim ExistingClassNames As New List(Of String)
                 Dim BOName As String = CType(SelectedNode.Tag, NodeInfo).BusinessObjectName
                 Dim BONameNoNS As String = GetBusinessObjectName(BOName)
                 Dim ProjectPK As Integer
@@ -637,11 +637,11 @@ Namespace AddIns
                     For Each BON As TreeNode In SelectedNode.Parent.Nodes
                         BOP = CType(BON.Tag, NodeInfo)
                         If _BusinessObjectPKs.ContainsKey(BOP.BusinessObjectName) Then
-                            OrphanEntries.Add(GetBusinessObjectName(BOP.BusinessObjectName))
+                            ExistingClassNames.Add(GetBusinessObjectName(BOP.BusinessObjectName))
                         End If
                         BOP = Nothing
                     Next
-                    BOO.GetOrphanClasses(OrphanEntries.ToArray, ProjectPK)
+                    BOO.GetOrphanClasses(ExistingClassNames.ToArray, ProjectPK)
                     If BOO.Count > 0 Then
                         If MessageForm.ShowMessage(GetOrphansExistMessageItem) = MessageFunctionType.Yes Then
                             PCBoPick = New PartialClassBuilderBOPicker(BOO, BONameNoNS)
