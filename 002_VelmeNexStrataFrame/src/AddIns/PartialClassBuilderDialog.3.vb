@@ -266,7 +266,7 @@ Partial Public Class PartialClassBuilderDialog
 
 #Region " Get Initial Code Internal "
     Private Function GetInitialCodeInternal(ByVal FileName As String, ByVal ParentProject As EnvDTE.Project) As String
-        Dim html As String = String.Empty
+        Dim code As String = String.Empty
         Dim bWasClosed As Boolean = False
         Dim wsp As EnvDTE.Window = Nothing
         Dim recordFile As EnvDTE.ProjectItem = Nothing
@@ -291,7 +291,7 @@ Partial Public Class PartialClassBuilderDialog
                 ' user's selection is left covering the whole file.
                 recordDoc = DirectCast(recordFile.Document.Object("TextDocument"), EnvDTE.TextDocument)
                 recordDoc.Selection.SelectAll()
-                html = recordDoc.Selection.Text
+                code = recordDoc.Selection.Text
 
                 'Put back the way it was
                 If bWasClosed Then
@@ -301,7 +301,7 @@ Partial Public Class PartialClassBuilderDialog
                 End If
             End If
 
-            Return html
+            Return code
 
         Catch ex As System.Exception
             Me.ShowErrorDialog(ex)
