@@ -104,7 +104,7 @@ Public Class PartialClassBuilderOracleDialog
 
             ' find all the databases
             For i = 0 To oTable.DefaultView.Count - 1
-                oRow = CType(oTable.DefaultView(i).Row, DataRow)
+                oRow = oTable.DefaultView(i).Row
 
                 ' Each owner is added once, in the order it first appears.
                 If Not (schemas.Contains(CStr(oRow.Item("OWNER")))) Then
@@ -124,7 +124,7 @@ Public Class PartialClassBuilderOracleDialog
         End Try
     End Sub
 
-    Private Function BuildDatabaseNode(ByVal TableSpace As String) As TreeNode
+    Private Function BuildDatabaseNode(ByVal Owner As String) As TreeNode
         Dim oDatabaseNode As New TreeNode
         Dim oDatabaseTable As DataTable
         Dim oDatabaseRow As DataRow
@@ -132,23 +132,23 @@ Public Class PartialClassBuilderOracleDialog
         Dim ndInfo As NodeInfo
         Dim oTable As TreeNode
 
-        oDatabaseNode.Text = TableSpace
+        oDatabaseNode.Text = Owner
         oDatabaseNode.ImageKey = "data.png"
         oDatabaseNode.SelectedImageKey = "data.png"
 
         ndInfo = New NodeInfo
         ndInfo.NodeType = NodeType.Database
-        ndInfo.Database = TableSpace
+        ndInfo.Database = Owner
         oDatabaseNode.Tag = ndInfo
 
         oDatabaseTable = _Connection.GetSchema("Tables")
         ' Doubling quotes keeps the filter valid for an owner with an apostrophe, e.g. O'NEIL
         ' becomes OWNER='O''NEIL'.
-        oDatabaseTable.DefaultView.RowFilter = "OWNER='" & Replace(TableSpace, "'", "''") & "'"
+        oDatabaseTable.DefaultView.RowFilter = "OWNER='" & Replace(Owner, "'", "''") & "'"
         oDatabaseTable.DefaultView.Sort = "TABLE_NAME"
 
         For i = 0 To oDatabaseTable.DefaultView.Count - 1
-            oDatabaseRow = CType(oDatabaseTable.DefaultView(i).Row, DataRow)
+            oDatabaseRow = oDatabaseTable.DefaultView(i).Row
 
             oTable = New TreeNode
 
@@ -159,9 +159,9 @@ Public Class PartialClassBuilderOracleDialog
             ndInfo = New NodeInfo
             ndInfo.NodeType = NodeType.Table
             ndInfo.TableName = CStr(oDatabaseRow.Item("TABLE_NAME"))
-            ndInfo.Schema = TableSpace
+            ndInfo.Schema = Owner
             ' In Oracle the owner is the schema, so Database and Schema both hold it.
-            ndInfo.Database = TableSpace
+            ndInfo.Database = Owner
             oTable.Tag = ndInfo
 
             oDatabaseNode.Nodes.Add(oTable)
