@@ -519,7 +519,6 @@ Namespace AddIns
         Private Function CompileProjectCollection() As Project()
             Try
                 Dim Projects As New List(Of Project)
-                Dim V As New PartialClassBuilderVSProject
                 If _DTE.Solution.Projects.Count > 0 Then
                     For Each Prj As Project In _DTE.Solution.Projects
                         Try
@@ -598,7 +597,7 @@ Namespace AddIns
                         ' The short name is what BuildBONode matches against pitem_classname. Two
                         ' business objects with the same short name in one project therefore
                         ' resolve to the same row.
-                        ProjBO.Name = CType(New SystemTypeStringConverter().ConvertToString(ProjBOFullname), String)
+                        ProjBO.Name = New SystemTypeStringConverter().ConvertToString(ProjBOFullname)
                         V.BusinessObjects.Add(ProjBO)
                     Next
                 Next

@@ -68,7 +68,6 @@ Public Class PartialClassBuilderOracleDialog
 #Region " Methods "
 
     Private Sub BuildTableTree()
-        Dim rowdatabases As DataView
         Dim oTable As DataTable
         Dim i As Integer
         Dim oRow As DataRow

@@ -35,8 +35,6 @@ Public Class PartialClassTypeFinder
 
 #Region "Constructor"
     Public Sub New(ByVal Value As String)
-        Dim c As New VelmeNex.StrataFrame.Extensibility.SystemTypeStringConverter
-
         ' This method call is required by the Windows Form Designer.
         Me.InitializeComponent()
 
