@@ -120,7 +120,7 @@ Public Class PartialClassBuilderProjectPicker
 
             ' Only a Save() result of 0 sets DialogResult to OK, which closes the picker; any
             ' other result leaves it open.
-            If Me.Save() = 0 Then
+            If Me.Save() = SaveUndoResult.Success Then
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
         Catch ex As Exception
