@@ -277,12 +277,12 @@ Partial Public Class PartialClassBuilderDialog
             If Not (recordFile Is Nothing) Then
                 ' Records whether the document was already open, so that only a window opened here
                 ' is closed again.
-                If Not recordFile.IsOpen("{FFFFFFFF-FFFF-FFFF-FFFF-FFFFFFFFFFFF}") Then
+                If Not recordFile.IsOpen(EnvDTE.Constants.vsViewKindAny) Then
                     bWasClosed = True
                 End If
 
                 Try
-                    wsp = recordFile.Open("{00000000-0000-0000-0000-000000000000}")
+                    wsp = recordFile.Open(EnvDTE.Constants.vsViewKindPrimary)
                 Catch ex As System.Exception
                     Throw
                 End Try

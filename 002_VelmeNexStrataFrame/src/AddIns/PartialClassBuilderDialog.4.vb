@@ -293,7 +293,7 @@ Partial Public Class PartialClassBuilderDialog
             If CodeFileProjectItem IsNot Nothing Then
 
                 'sets if the item was already open before the program ran
-                ItemWasAlreadyOpen = CodeFileProjectItem.IsOpen("{FFFFFFFF-FFFF-FFFF-FFFF-FFFFFFFFFFFF}")
+                ItemWasAlreadyOpen = CodeFileProjectItem.IsOpen(EnvDTE.Constants.vsViewKindAny)
 
                 'try to open the item
                 Try
