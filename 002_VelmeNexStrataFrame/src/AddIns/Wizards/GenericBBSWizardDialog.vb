@@ -152,7 +152,7 @@ Public Class GenericBBSWizardDialog
         Get
             Dim split() As String
 
-            split = CStr(cboBusiness.SelectedValue).Split(CChar("."))
+            split = CStr(cboBusiness.SelectedValue).Split("."c)
             Return split(split.Length - 1)
 
         End Get
