@@ -281,11 +281,7 @@ Partial Public Class PartialClassBuilderDialog
                     bWasClosed = True
                 End If
 
-                Try
-                    wsp = recordFile.Open(EnvDTE.Constants.vsViewKindPrimary)
-                Catch ex As System.Exception
-                    Throw
-                End Try
+                wsp = recordFile.Open(EnvDTE.Constants.vsViewKindPrimary)
 
                 ' SelectAll moves the editor selection. If the document was already open, the
                 ' user's selection is left covering the whole file.

@@ -295,13 +295,8 @@ Partial Public Class PartialClassBuilderDialog
                 'sets if the item was already open before the program ran
                 ItemWasAlreadyOpen = CodeFileProjectItem.IsOpen(EnvDTE.Constants.vsViewKindAny)
 
-                'try to open the item
-                Try
-                    EditItemWindow = CodeFileProjectItem.Open(EnvDTE.Constants.vsViewKindPrimary)
-                Catch ex As Exception
-                    'cannot open file for some reason, report it
-                    Throw
-                End Try
+                'open the item; a failure ends in the error dialog below
+                EditItemWindow = CodeFileProjectItem.Open(EnvDTE.Constants.vsViewKindPrimary)
 
                 Dim NewDoc As TextDocument = CType(CodeFileProjectItem.Document.Object("TextDocument"), TextDocument)
                 Dim Sp As EditPoint2 = CType(NewDoc.CreateEditPoint(), EditPoint2)
