@@ -1,6 +1,0 @@
-Namespace AddIns
-Partial Class PartialClassBuilderDialog
-    Inherits VelmeNex.StrataFrame.UI.Windows.Forms.StandardForm
-
-End Class
-End Namespace
