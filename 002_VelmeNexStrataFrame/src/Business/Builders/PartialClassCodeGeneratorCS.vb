@@ -1254,8 +1254,9 @@ Namespace Business.Builders
 
                     lcReturn.AppendLine("}")
                 ' For both ReturnAndSet options, the write stores the null replacement as DBNull.
-                ' A value equal to NullReplacementValue goes to the row as DBNull.Value. The getter turns DBNull back into the replacement. With a
-                ' replacement of -1, setting -1 stores DBNull and reading returns -1.
+                ' A value equal to NullReplacementValue goes to the row as DBNull.Value. The getter
+                ' turns DBNull back into the replacement. With a replacement of -1, setting -1 stores
+                ' DBNull and reading returns -1.
                 Case AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                     lcReturn.Append("if (value != ")
                     lcReturn.Append(FieldInfo.NullReplacementValue)
@@ -1303,6 +1304,14 @@ Namespace Business.Builders
 
             Return lcReturn.ToString
 
+        End Function
+
+        ''' <summary>
+        ''' The line that raises the changed event when the row's serialized bytes differ from
+        ''' loStream's. They are compared by content, as Equals on a byte array compares references.
+        ''' </summary>
+        Private Shared Function SerializedChangeCheck(ByVal FieldName As String) As String
+            Return "if (!(loRow[""" & FieldName & """] is Byte[]) || Convert.ToBase64String((Byte[]) loRow[""" & FieldName & """]) != Convert.ToBase64String(loStream.ToArray())) {llRaiseEvent = true;}"
         End Function
 
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -1424,20 +1433,12 @@ Namespace Business.Builders
             If Me._ChangedEvents = FieldEventsOptions.SingleEventForAllProperties OrElse Me._ChangedEvents = FieldEventsOptions.UniqueEventForEachProperty Then
                 Select Case FieldInfo.AllowNullType
                     Case AllowNullTypeOptions.DoNotAllowNulls, AllowNullTypeOptions.ReturnAlternateOnNull
-                        lcReturn.Append("if (!(loRow[""")
-                        lcReturn.Append(FieldInfo.Name)
-                        lcReturn.Append("""] is Byte[]) || Convert.ToBase64String((Byte[]) loRow[""")
-                        lcReturn.Append(FieldInfo.Name)
-                        lcReturn.AppendLine("""]) != Convert.ToBase64String(loStream.ToArray())) {llRaiseEvent = true;}")
+                        lcReturn.AppendLine(SerializedChangeCheck(FieldInfo.Name))
                     Case AllowNullTypeOptions.UseNullableGeneric, AllowNullTypeOptions.ReturnAndSetAlternateOnNullReferenceType, AllowNullTypeOptions.ReturnAndSetAlternateOnNullValueType
                         lcReturn.AppendLine(lcHasValue)
                         lcReturn.AppendLine("{")
 
-                        lcReturn.Append("if (!(loRow[""")
-                        lcReturn.Append(FieldInfo.Name)
-                        lcReturn.Append("""] is Byte[]) || Convert.ToBase64String((Byte[]) loRow[""")
-                        lcReturn.Append(FieldInfo.Name)
-                        lcReturn.AppendLine("""]) != Convert.ToBase64String(loStream.ToArray())) {llRaiseEvent = true;}")
+                        lcReturn.AppendLine(SerializedChangeCheck(FieldInfo.Name))
 
                         lcReturn.AppendLine("}")
                         lcReturn.AppendLine("else")

@@ -810,6 +810,14 @@ Namespace Business.Builders
             Return lcCode.ToString
         End Function
 
+        ''' <summary>
+        ''' The line that raises the changed event when the row's serialized bytes differ from
+        ''' loStream's. They are compared by content, as Equals on a byte array compares references.
+        ''' </summary>
+        Private Shared Function SerializedChangeCheck(ByVal FieldName As String) As String
+            Return "If Not (TypeOf loRow.Item(""" & FieldName & """) Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""" & FieldName & """), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True"
+        End Function
+
         Private Function BuildFieldSetSerialized(ByVal FieldInfo As PartialClassBuilderFieldInfo) As String
             Dim lcCode As New System.Text.StringBuilder(1024)
             Dim lcRow As String
@@ -897,19 +905,11 @@ Namespace Business.Builders
                 Select Case FieldInfo.AllowNullType
                     Case AllowNullTypeOptions.DoNotAllowNulls, _
                             AllowNullTypeOptions.ReturnAlternateOnNull
-                        lcCode.Append("If Not (TypeOf loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
+                        lcCode.AppendLine(SerializedChangeCheck(FieldInfo.Name))
 
                     Case AllowNullTypeOptions.UseNullableGeneric
                         lcCode.AppendLine("If value.HasValue Then")
-                        lcCode.Append("If Not (TypeOf loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
+                        lcCode.AppendLine(SerializedChangeCheck(FieldInfo.Name))
                         lcCode.AppendLine("Else")
                         lcCode.Append("If Not loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
@@ -920,11 +920,7 @@ Namespace Business.Builders
                         lcCode.Append("If value IsNot ")
                         lcCode.Append(FieldInfo.NullReplacementValue)
                         lcCode.AppendLine(" Then")
-                        lcCode.Append("If Not (TypeOf loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
+                        lcCode.AppendLine(SerializedChangeCheck(FieldInfo.Name))
                         lcCode.AppendLine("Else")
                         lcCode.Append("If Not loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
@@ -935,11 +931,7 @@ Namespace Business.Builders
                         lcCode.Append("If value <> ")
                         lcCode.Append(FieldInfo.NullReplacementValue)
                         lcCode.AppendLine(" Then")
-                        lcCode.Append("If Not (TypeOf loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.Append(""") Is Byte() AndAlso Convert.ToBase64String(CType(loRow.Item(""")
-                        lcCode.Append(FieldInfo.Name)
-                        lcCode.AppendLine("""), Byte())) = Convert.ToBase64String(loStream.ToArray())) Then llRaiseEvent = True")
+                        lcCode.AppendLine(SerializedChangeCheck(FieldInfo.Name))
                         lcCode.AppendLine("Else")
                         lcCode.Append("If Not loRow.Item(""")
                         lcCode.Append(FieldInfo.Name)
