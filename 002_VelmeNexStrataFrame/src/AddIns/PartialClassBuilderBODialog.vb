@@ -315,9 +315,7 @@ Public Class PartialClassBuilderBODialog
             If RegKey Is Nothing Then
                 RegKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
             End If
-        Catch ex As System.Security.SecurityException
-            RegKey = My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
-        Catch ex As UnauthorizedAccessException
+        Catch ex As Exception When TypeOf ex Is System.Security.SecurityException OrElse TypeOf ex Is UnauthorizedAccessException
             RegKey = My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\VelmeNex\Mapper")
         End Try
         Return RegKey
