@@ -11,7 +11,7 @@ using Xunit;
 
 namespace VelmeNex.StrataFrame.Package.Tests
 {
-    /// <summary>The Database Connection command, through its package command, on a store made from the schema file.</summary>
+    /// <summary>The Database Connection dialog, through its package command, on a store made from the schema file.</summary>
     public class DatabaseConnectionTests
     {
         /// <summary>Fills in the connection dialog once it is open and presses OK.</summary>
